@@ -1,0 +1,418 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FKagami
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FKagami))
+        Me.RadioButton4 = New System.Windows.Forms.RadioButton
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.RadioButton3 = New System.Windows.Forms.RadioButton
+        Me.TxtMassage = New System.Windows.Forms.TextBox
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.TxtL = New System.Windows.Forms.TextBox
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox
+        Me.RadioButton2 = New System.Windows.Forms.RadioButton
+        Me.RadioButton1 = New System.Windows.Forms.RadioButton
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox
+        Me.Label12 = New System.Windows.Forms.Label
+        Me.Label13 = New System.Windows.Forms.Label
+        Me.Label14 = New System.Windows.Forms.Label
+        Me.TxtS = New System.Windows.Forms.TextBox
+        Me.TxtT = New System.Windows.Forms.TextBox
+        Me.TxtD = New System.Windows.Forms.TextBox
+        Me.TxtC = New System.Windows.Forms.TextBox
+        Me.TxtX = New System.Windows.Forms.TextBox
+        Me.TxtR = New System.Windows.Forms.TextBox
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox
+        Me.Button4 = New System.Windows.Forms.Button
+        Me.Button3 = New System.Windows.Forms.Button
+        Me.Button1 = New System.Windows.Forms.Button
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.GroupBox2.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'RadioButton4
+        '
+        Me.RadioButton4.Location = New System.Drawing.Point(70, 10)
+        Me.RadioButton4.Name = "RadioButton4"
+        Me.RadioButton4.Size = New System.Drawing.Size(55, 18)
+        Me.RadioButton4.TabIndex = 1
+        Me.RadioButton4.Text = "円筒"
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.ForeColor = System.Drawing.Color.DarkOrange
+        Me.Label6.Location = New System.Drawing.Point(40, 270)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(52, 14)
+        Me.Label6.TabIndex = 113
+        Me.Label6.Text = "[NOTE]"
+        '
+        'RadioButton3
+        '
+        Me.RadioButton3.Checked = True
+        Me.RadioButton3.Location = New System.Drawing.Point(15, 10)
+        Me.RadioButton3.Name = "RadioButton3"
+        Me.RadioButton3.Size = New System.Drawing.Size(55, 18)
+        Me.RadioButton3.TabIndex = 0
+        Me.RadioButton3.TabStop = True
+        Me.RadioButton3.Text = "平板"
+        '
+        'TxtMassage
+        '
+        Me.TxtMassage.BackColor = System.Drawing.SystemColors.ControlLightLight
+        Me.TxtMassage.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TxtMassage.ForeColor = System.Drawing.Color.DarkOrange
+        Me.TxtMassage.Location = New System.Drawing.Point(43, 287)
+        Me.TxtMassage.Name = "TxtMassage"
+        Me.TxtMassage.Size = New System.Drawing.Size(481, 14)
+        Me.TxtMassage.TabIndex = 112
+        Me.TxtMassage.TabStop = False
+        '
+        'Label15
+        '
+        Me.Label15.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label15.Location = New System.Drawing.Point(40, 126)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(110, 21)
+        Me.Label15.TabIndex = 111
+        Me.Label15.Text = "ﾉｽﾞﾙ長さ  Lmm"
+        '
+        'TxtL
+        '
+        Me.TxtL.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtL.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TxtL.Location = New System.Drawing.Point(156, 126)
+        Me.TxtL.Name = "TxtL"
+        Me.TxtL.Size = New System.Drawing.Size(128, 21)
+        Me.TxtL.TabIndex = 4
+        Me.TxtL.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label5
+        '
+        Me.Label5.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label5.Location = New System.Drawing.Point(40, 240)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(110, 18)
+        Me.Label5.TabIndex = 110
+        Me.Label5.Text = "型紙用途"
+        '
+        'GroupBox2
+        '
+        Me.GroupBox2.Controls.Add(Me.RadioButton4)
+        Me.GroupBox2.Controls.Add(Me.RadioButton3)
+        Me.GroupBox2.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.GroupBox2.Location = New System.Drawing.Point(156, 230)
+        Me.GroupBox2.Name = "GroupBox2"
+        Me.GroupBox2.Size = New System.Drawing.Size(128, 32)
+        Me.GroupBox2.TabIndex = 10
+        Me.GroupBox2.TabStop = False
+        '
+        'RadioButton2
+        '
+        Me.RadioButton2.Location = New System.Drawing.Point(70, 10)
+        Me.RadioButton2.Name = "RadioButton2"
+        Me.RadioButton2.Size = New System.Drawing.Size(55, 18)
+        Me.RadioButton2.TabIndex = 1
+        Me.RadioButton2.Text = "内径"
+        '
+        'RadioButton1
+        '
+        Me.RadioButton1.Checked = True
+        Me.RadioButton1.Location = New System.Drawing.Point(15, 10)
+        Me.RadioButton1.Name = "RadioButton1"
+        Me.RadioButton1.Size = New System.Drawing.Size(55, 18)
+        Me.RadioButton1.TabIndex = 0
+        Me.RadioButton1.TabStop = True
+        Me.RadioButton1.Text = "外径"
+        '
+        'Label8
+        '
+        Me.Label8.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label8.Location = New System.Drawing.Point(40, 208)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(110, 18)
+        Me.Label8.TabIndex = 109
+        Me.Label8.Text = "径寸法基準"
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.RadioButton2)
+        Me.GroupBox1.Controls.Add(Me.RadioButton1)
+        Me.GroupBox1.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.GroupBox1.Location = New System.Drawing.Point(156, 198)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(128, 32)
+        Me.GroupBox1.TabIndex = 9
+        Me.GroupBox1.TabStop = False
+        '
+        'CheckBox1
+        '
+        Me.CheckBox1.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.CheckBox1.ForeColor = System.Drawing.Color.Blue
+        Me.CheckBox1.Location = New System.Drawing.Point(292, 78)
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.Size = New System.Drawing.Size(48, 24)
+        Me.CheckBox1.TabIndex = 11
+        Me.CheckBox1.Text = "鉛直"
+        '
+        'Label12
+        '
+        Me.Label12.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label12.Location = New System.Drawing.Point(40, 150)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(110, 21)
+        Me.Label12.TabIndex = 108
+        Me.Label12.Text = "口径分割数 S"
+        '
+        'Label13
+        '
+        Me.Label13.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label13.Location = New System.Drawing.Point(40, 174)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(110, 21)
+        Me.Label13.TabIndex = 107
+        Me.Label13.Text = "板　　厚  tmm"
+        '
+        'Label14
+        '
+        Me.Label14.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label14.Location = New System.Drawing.Point(40, 102)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(110, 21)
+        Me.Label14.TabIndex = 106
+        Me.Label14.Text = "ﾉｽﾞﾙ口径 ｄmm"
+        '
+        'TxtS
+        '
+        Me.TxtS.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtS.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TxtS.Location = New System.Drawing.Point(156, 150)
+        Me.TxtS.Name = "TxtS"
+        Me.TxtS.Size = New System.Drawing.Size(128, 21)
+        Me.TxtS.TabIndex = 5
+        Me.TxtS.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'TxtT
+        '
+        Me.TxtT.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtT.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TxtT.Location = New System.Drawing.Point(156, 174)
+        Me.TxtT.Name = "TxtT"
+        Me.TxtT.Size = New System.Drawing.Size(128, 21)
+        Me.TxtT.TabIndex = 6
+        Me.TxtT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'TxtD
+        '
+        Me.TxtD.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtD.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TxtD.Location = New System.Drawing.Point(156, 102)
+        Me.TxtD.Name = "TxtD"
+        Me.TxtD.Size = New System.Drawing.Size(128, 21)
+        Me.TxtD.TabIndex = 3
+        Me.TxtD.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'TxtC
+        '
+        Me.TxtC.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtC.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TxtC.Location = New System.Drawing.Point(156, 78)
+        Me.TxtC.Name = "TxtC"
+        Me.TxtC.Size = New System.Drawing.Size(128, 21)
+        Me.TxtC.TabIndex = 2
+        Me.TxtC.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'TxtX
+        '
+        Me.TxtX.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtX.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TxtX.Location = New System.Drawing.Point(156, 52)
+        Me.TxtX.Name = "TxtX"
+        Me.TxtX.Size = New System.Drawing.Size(128, 21)
+        Me.TxtX.TabIndex = 1
+        Me.TxtX.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'TxtR
+        '
+        Me.TxtR.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtR.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TxtR.Location = New System.Drawing.Point(156, 25)
+        Me.TxtR.Name = "TxtR"
+        Me.TxtR.Size = New System.Drawing.Size(128, 21)
+        Me.TxtR.TabIndex = 0
+        Me.TxtR.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'PictureBox1
+        '
+        Me.PictureBox1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.PictureBox1.Location = New System.Drawing.Point(318, 108)
+        Me.PictureBox1.Name = "PictureBox1"
+        Me.PictureBox1.Size = New System.Drawing.Size(205, 160)
+        Me.PictureBox1.TabIndex = 105
+        Me.PictureBox1.TabStop = False
+        '
+        'Button4
+        '
+        Me.Button4.BackColor = System.Drawing.SystemColors.ActiveBorder
+        Me.Button4.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.Button4.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Button4.Location = New System.Drawing.Point(435, 57)
+        Me.Button4.Name = "Button4"
+        Me.Button4.Size = New System.Drawing.Size(88, 24)
+        Me.Button4.TabIndex = 14
+        Me.Button4.Text = "閉じる"
+        Me.Button4.UseVisualStyleBackColor = False
+        '
+        'Button3
+        '
+        Me.Button3.BackColor = System.Drawing.SystemColors.ActiveBorder
+        Me.Button3.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.Button3.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Button3.Location = New System.Drawing.Point(435, 25)
+        Me.Button3.Name = "Button3"
+        Me.Button3.Size = New System.Drawing.Size(88, 24)
+        Me.Button3.TabIndex = 13
+        Me.Button3.Text = "ﾃﾞｰﾀ出力"
+        Me.Button3.UseVisualStyleBackColor = False
+        '
+        'Button1
+        '
+        Me.Button1.BackColor = System.Drawing.SystemColors.ActiveBorder
+        Me.Button1.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.Button1.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Button1.Location = New System.Drawing.Point(340, 25)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(88, 24)
+        Me.Button1.TabIndex = 12
+        Me.Button1.Text = "計算"
+        Me.Button1.UseVisualStyleBackColor = False
+        '
+        'Label7
+        '
+        Me.Label7.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label7.Location = New System.Drawing.Point(40, 78)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(110, 21)
+        Me.Label7.TabIndex = 104
+        Me.Label7.Text = "取付角度  C°"
+        '
+        'Label3
+        '
+        Me.Label3.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label3.Location = New System.Drawing.Point(40, 52)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(110, 21)
+        Me.Label3.TabIndex = 102
+        Me.Label3.Text = "ﾉｽﾞﾙ位置  Xmm"
+        '
+        'Label1
+        '
+        Me.Label1.Font = New System.Drawing.Font("ＭＳ ゴシック", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label1.Location = New System.Drawing.Point(40, 25)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(110, 21)
+        Me.Label1.TabIndex = 100
+        Me.Label1.Text = "半　　径  Rmm"
+        '
+        'FKagami
+        '
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Inherit
+        Me.BackColor = System.Drawing.SystemColors.Info
+        Me.ClientSize = New System.Drawing.Size(557, 319)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.TxtMassage)
+        Me.Controls.Add(Me.Label15)
+        Me.Controls.Add(Me.TxtL)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.GroupBox2)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.CheckBox1)
+        Me.Controls.Add(Me.Label12)
+        Me.Controls.Add(Me.Label13)
+        Me.Controls.Add(Me.Label14)
+        Me.Controls.Add(Me.TxtS)
+        Me.Controls.Add(Me.TxtT)
+        Me.Controls.Add(Me.TxtD)
+        Me.Controls.Add(Me.TxtC)
+        Me.Controls.Add(Me.TxtX)
+        Me.Controls.Add(Me.TxtR)
+        Me.Controls.Add(Me.PictureBox1)
+        Me.Controls.Add(Me.Button4)
+        Me.Controls.Add(Me.Button3)
+        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label1)
+        Me.Font = New System.Drawing.Font("MS UI Gothic", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Location = New System.Drawing.Point(40, 100)
+        Me.MaximizeBox = False
+        Me.Name = "FKagami"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "ﾉｽﾞﾙ付鏡板"
+        Me.GroupBox2.ResumeLayout(False)
+        Me.GroupBox1.ResumeLayout(False)
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+  End Sub
+    Friend WithEvents RadioButton4 As System.Windows.Forms.RadioButton
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents RadioButton3 As System.Windows.Forms.RadioButton
+    Friend WithEvents TxtMassage As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents TxtL As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents TxtS As System.Windows.Forms.TextBox
+    Friend WithEvents TxtT As System.Windows.Forms.TextBox
+    Friend WithEvents TxtD As System.Windows.Forms.TextBox
+    Friend WithEvents TxtC As System.Windows.Forms.TextBox
+    Friend WithEvents TxtX As System.Windows.Forms.TextBox
+    Friend WithEvents TxtR As System.Windows.Forms.TextBox
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+End Class
