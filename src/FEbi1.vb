@@ -3,7 +3,7 @@ Imports System.Math
 Public Class FEbi1
 
     Private Sub FEbi1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\ebi1.gif")
+        Me.PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/ebi1.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
 

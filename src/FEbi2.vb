@@ -411,7 +411,7 @@ ERR_RTN:
     ''' S and T start from the shared TxtSg and TxtTg values.
     ''' </summary>
     Private Sub FEbi2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = System.Drawing.Bitmap.FromFile(Path & "manual\ebi2.gif")
+        PictureBox1.Image = System.Drawing.Bitmap.FromFile(Path & "manual/ebi2.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -7,7 +7,7 @@ Public Class FEnen1
 
     Private Sub Enen1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'コントロールの配置
-        PictureBox1.Image = Image.FromFile(Path & "manual\Enen1.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/Enen1.gif")
         ' S is hidden at start because the _R mode is checked by default, and only the XY mode
         ' uses it.
         TxtS.Text = TxtSg : TxtT.Text = TxtTg : Label7.Visible = False : TxtS.Visible = False

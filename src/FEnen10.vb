@@ -821,7 +821,7 @@ DXF_Error:
 
     Private Sub FEnen10_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        PictureBox1.Image = Image.FromFile(Path & "manual\Enen10.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/Enen10.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

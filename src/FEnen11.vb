@@ -624,7 +624,7 @@ ErrorHandller:
 
     Private Sub FEnen11_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Path is joined without a separator, so it must end with one.
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual\Enen11.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual/Enen11.gif")
 
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg

@@ -1,7 +1,7 @@
 Public Class FEnen12
 
     Private Sub Enen12_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path & "manual\Enen12.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/Enen12.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -3,7 +3,7 @@ Public Class FEnen13
 
     Private Sub FEnen13_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Image.FromFile throws when the file under Path is missing.
-        PictureBox1.Image = Image.FromFile(Path & "manual\Enen13.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/Enen13.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

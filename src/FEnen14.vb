@@ -3,7 +3,7 @@ Public Class FEnen14
 
     Private Sub FEnen14_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' S and t start from the shared defaults TxtSg and TxtTg each time the form loads.
-        PictureBox1.Image = Image.FromFile(path + "manual\Enen14.gif")
+        PictureBox1.Image = Image.FromFile(path + "manual/Enen14.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -8,7 +8,7 @@ Imports System.Math
 Public Class FEnen15
     Private Sub Enen12_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Path must end with a backslash, because the subfolder name is appended directly.
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\Enen15.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/Enen15.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

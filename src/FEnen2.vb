@@ -2,7 +2,7 @@ Public Class FEnen2
     Private Sub Enen2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '**   Enen2     画面設定    **
 
-        PictureBox1.Image = Image.FromFile(Path & "manual\Enen2.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/Enen2.gif")
 
         ' S and t start from the shared TxtSg and TxtTg. The other boxes start empty.
         TxtS.Text = TxtSg

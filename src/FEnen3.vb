@@ -433,7 +433,7 @@ errd:
     Private Sub Enen3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The GIF must exist under Path; Image.FromFile throws if it is missing.
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual\Enen3.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual/Enen3.gif")
 
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg

@@ -773,7 +773,7 @@ Timerr:
 
     Private Sub FEnen4_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' No error handler here, so a missing image file raises an exception while the form loads.
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual\Enen4.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual/Enen4.gif")
 
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg

@@ -701,7 +701,7 @@ Err_PRO:
     '********************************************************
     Private Sub FEnen5_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Path is joined without a separator, so it must end with one.
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\Enen5.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/Enen5.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

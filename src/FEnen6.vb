@@ -455,7 +455,7 @@ err:
 
 
     Private Sub FEnen6_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path & "manual\Enen6.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/Enen6.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
 

@@ -2,7 +2,7 @@ Public Class FEnen7
     Friend Flag As Byte
 
     Private Sub FEnen7_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path & "manual\Enen7.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/Enen7.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

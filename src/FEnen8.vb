@@ -797,7 +797,7 @@ Err_Button3_Click:
 
 #Region "ロード＆戻り"
     Private Sub FEnen8_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path & "manual\" & "Enen8.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/" & "Enen8.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

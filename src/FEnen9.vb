@@ -599,7 +599,7 @@ ERRTRAP:
 
     Private Sub FEnen9_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Image.FromFile throws if the picture is missing, and this handler has no error trap.
-        PictureBox1.Image = Image.FromFile(Path & "manual\Enen9.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/Enen9.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -463,7 +463,7 @@ ErrorCatch:
 
         ' Image.FromFile raises an exception if the file is missing, and this handler has no On
         ' Error.
-        PictureBox1.Image = Image.FromFile(Path & "manual\enhei1.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/enhei1.gif")
 
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg

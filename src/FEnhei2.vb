@@ -545,7 +545,7 @@ ERR_Renamed:
 
 
     Private Sub FEnhei2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.PictureBox1.Image = Image.FromFile(Path & "manual\enhei2.gif")
+        Me.PictureBox1.Image = Image.FromFile(Path & "manual/enhei2.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

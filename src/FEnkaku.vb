@@ -158,7 +158,7 @@ Err_Dxf:
 
 #Region "始まり(ﾌｫｰﾑ)"
     Private Sub FEnkaku_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path & "manual\enkaku.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/enkaku.gif")
 
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg

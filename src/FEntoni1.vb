@@ -400,7 +400,7 @@ Err_:   Call Err_Message(Err.Number)
     End Sub
 
     Private Sub FEntoni1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path & "manual\entoni1.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/entoni1.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

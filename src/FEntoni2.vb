@@ -319,7 +319,7 @@ Err_Button3_Click:      ' エラー処理
     End Sub
 
     Private Sub FEntoni2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path & "manual\entoni2.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/entoni2.gif")
         TxtS.Text = TxtSg : TxtT.Text = TxtTg
     End Sub
 

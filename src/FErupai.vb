@@ -424,7 +424,7 @@ err:
     '**********************************************************************
     Private Sub FErupai_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        PictureBox1.Image = Image.FromFile(Path + "manual\erupai.gif")
+        PictureBox1.Image = Image.FromFile(Path + "manual/erupai.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
 

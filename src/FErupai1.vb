@@ -300,7 +300,7 @@ Err_Renamed:
 
     Private Sub FErupai1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Image.FromFile throws here in Load if the file is not under Path.
-        PictureBox1.Image = Image.FromFile(Path & "manual\erupai1.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/erupai1.gif")
         ' S and t start from the shared defaults TxtSg and TxtTg.
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg

@@ -324,7 +324,7 @@ Err_Btn3_Click:
     End Sub
 
     Private Sub FErupai_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual\paieru.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual/paieru.gif")
         TxtS.Text = TxtSg : TxtT.Text = TxtTg
 
     End Sub

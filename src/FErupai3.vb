@@ -423,7 +423,7 @@ Err1:
 
     Private Sub FErupai3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\erupai3.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/erupai3.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
 

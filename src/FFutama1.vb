@@ -683,7 +683,7 @@ Err:
     Private Sub FFutama1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'ファイル選択
-        Me.PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual\futama1.gif")
+        Me.PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual/futama1.gif")
 
         'グローバル変数初期化
         Me.TxtS.Text = TxtSg

@@ -417,7 +417,7 @@ L0:     Call Err_Message(Err.Number)
     End Sub
 
     Private Sub FFutama2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\futama2.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/futama2.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -576,7 +576,7 @@ BANKIERR:
     '--------------------------------------------------------------ロード時
     Private Sub FFutama3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        PictureBox1.Image = Image.FromFile(Path & "manual\futama3.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/futama3.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -778,7 +778,7 @@ display_error:
 
 
     Private Sub FFutama4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        PictureBox1.Image = Image.FromFile(Path + "manual\futama4.gif")
+        PictureBox1.Image = Image.FromFile(Path + "manual/futama4.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

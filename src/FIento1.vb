@@ -289,7 +289,7 @@ Err_Cmd3:
     End Sub
 
     Private Sub FIento1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\iento1.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/iento1.gif")
         ' Split count and plate thickness start from the shared defaults TxtSg and TxtTg.
         TxtS.Text = TxtSg : TxtT.Text = TxtTg
     End Sub

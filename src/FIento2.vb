@@ -302,7 +302,7 @@ EndP:
     End Sub
 
     Private Sub FIento2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path & "manual\iento2.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/iento2.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -3,7 +3,7 @@ Public Class FKagami
 
     Private Sub FKagami_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Image.FromFile throws if the file is missing, and Load has no error handler.
-        PictureBox1.Image = Image.FromFile(Path + "manual\kagami.gif")
+        PictureBox1.Image = Image.FromFile(Path + "manual/kagami.gif")
 
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg

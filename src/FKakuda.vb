@@ -515,7 +515,7 @@ OOPS:
 
     Private Sub FKakuda_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Path is joined to the file name directly, so it must end with a separator.
-        Me.PictureBox1.Image = Image.FromFile(Path & "manual\kakuda.gif")
+        Me.PictureBox1.Image = Image.FromFile(Path & "manual/kakuda.gif")
         TxtS.Text = TxtSg
     End Sub
     'EndCAL用

@@ -13,7 +13,7 @@ Public Class FKakuensui
     ''' </summary>
     Private Sub Enen2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'ファイルから読み込み
-        PictureBox1.Image = Image.FromFile(Path & "manual\kaensu.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/kaensu.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -408,7 +408,7 @@ ErrorHandler:
 
     Private Sub FKakuer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Path must end with a separator, since the subfolder is appended directly.
-        PictureBox1.Image = Image.FromFile(Path & "manual\kakuer.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/kakuer.gif")
         TxtT.Text = TxtTg
     End Sub
 

@@ -736,7 +736,7 @@ Err_Rtn:    'エラー時の処理
     ''' </summary>
     Private Sub FKakuma1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\kakuma1.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/kakuma1.gif")
 
         TxtS.Text = TxtSg          ' 口径表示
         TxtT.Text = TxtTg          ' 板厚表示

@@ -534,7 +534,7 @@ Public Class FKakuma2
 
     Private Sub FKakuma2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The preview image is loaded from the manual folder under Path.
-        PictureBox1.Image = Image.FromFile(Path & "manual\kakuma2.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/kakuma2.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

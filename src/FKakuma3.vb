@@ -846,7 +846,7 @@ Err_Renamed:
     End Sub
     Private Sub FKakuma3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Image.FromFile raises an exception if the file is missing or is not an image.
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\kakuma3.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/kakuma3.gif")
 
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg

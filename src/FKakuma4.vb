@@ -786,7 +786,7 @@ Err:    Call Err_Message(Err.Number)
     End Sub
 
     Private Sub FKakuma4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path & "manual\kakuma4.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/kakuma4.gif")
         TxtS.Text = TxtSg : TxtT.Text = TxtTg
     End Sub
 

@@ -658,7 +658,7 @@ Err1:
 
     Private Sub FKakuma2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '画像ファイル呼び込み
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual\kakuma5.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path + "manual/kakuma5.gif")
 
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg

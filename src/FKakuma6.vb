@@ -625,7 +625,7 @@ Err_Renamed:
     ''' </summary>
     Private Sub FKakuma3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        PictureBox1.Image = Image.FromFile(Path & "manual\kakuma6.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/kakuma6.gif")
         TxtS.Text = TxtSg : TxtT.Text = TxtTg
     End Sub
     Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.Click

@@ -636,7 +636,7 @@ E_BTN:
     Private Sub FKakusu1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Image.FromFile throws if the file is missing, and this handler has no error trap.
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\kakusu1.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/kakusu1.gif")
 
         TxtT.Text = TxtTg
 

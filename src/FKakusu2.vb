@@ -1138,7 +1138,7 @@ ErrorHandler:
     ''' and TxtTg.
     ''' </summary>
     Private Sub FKakusu2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path + "manual\kakusu2.gif")
+        PictureBox1.Image = Image.FromFile(Path + "manual/kakusu2.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

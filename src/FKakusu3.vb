@@ -687,7 +687,7 @@ Err_Renamed:
     End Sub
 
     Private Sub FKakusu3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path & "manual\kakusu3.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/kakusu3.gif")
         TxtT.Text = TxtTg
     End Sub
 

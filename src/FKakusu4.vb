@@ -493,7 +493,7 @@ Err_gaido2:
 #Region "フォーム処理"
     Private Sub FKakusu4_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Path must end with a separator, since the folder name is appended directly.
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\kakusu4.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/kakusu4.gif")
         TxtT.Text = TxtTg
     End Sub
 

@@ -9,9 +9,9 @@ Public Class FSukurr
     End Sub
 
     Private Sub FSukurr_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Path must end with a separator, since "manual\" is appended directly. Image.FromFile
+        ' Path must end with a separator, since "manual/" is appended directly. Image.FromFile
         ' keeps the file locked while the image is in use.
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\" & "sukurr.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/" & "sukurr.gif")
         TxtT.Text = TxtTg
         TxtS.Text = TxtSg
     End Sub

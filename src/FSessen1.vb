@@ -539,7 +539,7 @@ ErrMsg:
 
     Private Sub FSessen1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Image.FromFile raises an exception if the file is missing.
-        PictureBox1.Image = Image.FromFile(Path & "manual\sessen1.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/sessen1.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

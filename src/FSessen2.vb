@@ -543,7 +543,7 @@ ErrHand:
     ''' S and t start from the shared defaults TxtSg and TxtTg.
     ''' </summary>
     Private Sub FSessen2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = Image.FromFile(Path + "manual\sessen2.gif")
+        PictureBox1.Image = Image.FromFile(Path + "manual/sessen2.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

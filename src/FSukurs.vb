@@ -320,7 +320,7 @@ Button3_Click_Error:
 
     Private Sub FSukurs_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Path is joined without a separator, so it must end with one.
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\sukurs.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/sukurs.gif")
         TxtT.Text = TxtTg
     End Sub
 

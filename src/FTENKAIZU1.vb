@@ -7,7 +7,7 @@ Public Class FTenkaizu1
 
     Private Sub FTenkaizu1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
 
-        Dim PenBlue As New Pen(Color.Blue)
+        Dim PenBlue As New Pen(System.Drawing.Color.Blue)
 
         Dim I, J As Short
         Dim X_A, Y_A, W_A, H_A, X_1, Y_1, X_2, Y_2 As Single

@@ -14,7 +14,7 @@ Public Class FTenkaizu2
             WakuSakuzu_C(LENGXX, WIDEXX, Red, e)
         End If
 
-        Dim PenBlue As New Pen(Color.Blue)
+        Dim PenBlue As New Pen(System.Drawing.Color.Blue)
 
         Dim I, J As Short
         Dim X_A, Y_A, W_A, H_A, X_1, Y_1, X_2, Y_2 As Single

@@ -592,7 +592,7 @@ ERR1:   Err_Message(Err.Number)
     Private Sub FTokan1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Path must end with a separator for this file path to resolve.
-        PictureBox1.Image = Image.FromFile(Path & "manual\tokan1.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/tokan1.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -561,7 +561,7 @@ F_err:
     Private Sub FTokan2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The guide picture is read from the manual folder under Path. The S and t boxes take
         ' their defaults from TxtSg and TxtTg.
-        PictureBox1.Image = Image.FromFile(Path & "manual\tokan2.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/tokan2.gif")
         TxtS.Text = TxtSg : TxtT.Text = TxtTg
     End Sub
 

@@ -575,7 +575,7 @@ error_trap:
 
     Private Sub FTokan3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Image.FromFile throws if the picture is missing, and this handler has no error trap.
-        PictureBox1.Image = Image.FromFile(Path & "manual\tokan3.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/tokan3.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -720,7 +720,7 @@ ErrE:
 
 	Private Sub FTokan4_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
-		PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\tokan4.gif")
+		PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/tokan4.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
 

@@ -665,7 +665,7 @@ Err_Renamed:
     End Sub
 
     Private Sub FTokan5_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\tokan5.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/tokan5.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

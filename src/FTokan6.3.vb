@@ -4,7 +4,8 @@ Imports System.Drawing.Drawing2D
 Partial Public Class FTokan6
     Inherits System.Windows.Forms.Form
 
-    Friend CB As Double
+    Friend CA, CB As Double
+    Friend dCount(5), dCount4, dCount5 As Short
 
     Friend WithEvents TxtC As System.Windows.Forms.TextBox
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
@@ -23,7 +24,7 @@ Partial Public Class FTokan6
 
         ' Path must end with a separator. Image.FromFile throws if the file is missing, and it
         ' keeps the file open while the image is in use.
-        PictureBox1.Image = Image.FromFile(Path & "manual\tokan6.gif")
+        PictureBox1.Image = Image.FromFile(Path & "manual/tokan6.gif")
 
         ' S and T start from the shared TxtSg and TxtTg values, not from the designer text.
         TxtS.Text = TxtSg

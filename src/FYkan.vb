@@ -492,7 +492,7 @@ ErrorHandle:
     ''' missing.
     ''' </summary>
     Private Sub FYkan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual\ykan.gif")
+        PictureBox1.Image = System.Drawing.Image.FromFile(Path & "manual/ykan.gif")
         TxtS.Text = TxtSg
         TxtT.Text = TxtTg
     End Sub

@@ -655,7 +655,7 @@ Err_Renamed:
         Call Err_Message(Err.Number)
     End Sub
     Private Sub FTokan11_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.PictureBox1.Image = System.Drawing.Bitmap.FromFile(Path & "manual\tokan11.gif")
+        Me.PictureBox1.Image = System.Drawing.Bitmap.FromFile(Path & "manual/tokan11.gif")
         Me.TxtS.Text = TxtSg
         Me.TxtT.Text = TxtTg
     End Sub

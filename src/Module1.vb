@@ -45,14 +45,15 @@ Module Module1
     ''' Path is the program folder (ZUMEN.DAT, convert.exe); Pathf is the common application data
     ''' folder holding the .TMP files that Temp_Del deletes.
     ''' </summary>
-    Public Path As String = Application.StartupPath & "\"
-    Public Pathf As String = Application.CommonAppDataPath & "\"
+    Public Path As String = Application.StartupPath & "/"
+    Public Pathf As String = Application.CommonAppDataPath & "/"
     Public ArcCount As Single
     Public PicCount As Single
     Public LineCount As Single
     Public DotCounts As Single
     Public DotCountr As Single
     Public Const PI As Double = 3.14159265358979
+    Public Const Pai As Double = PI, Pie As Double = PI, Pai2 As Double = PI * 2, PI2 As Double = PI * 2
     Public WIDEXmax(), WIDEXmin(), LENGXmax(), LENGXmin() As Double
     Public DD1, DD2, RD2, A, B, C, XXD, YYD, XXDi, YYDi As Double
 
@@ -815,6 +816,7 @@ Err_Del:
         Dim FA As New FANSWER
         Dim FO As New FANSOUT
         Dim TempS As String = ""
+        Module1.Fa = FA : Module1.Fo = FO
         FO.Show()
         FO.Hide()
         FA.Show()
@@ -834,6 +836,7 @@ Err_Del:
         Dim FA As New FANSWER
         Dim FO As New FANSOUT
         Dim TempS As String = ""
+        Module1.Fa = FA : Module1.Fo = FO
         FO.Show()
         FO.Hide()
         FA.Show()
@@ -864,8 +867,8 @@ Err_Del:
     End Sub
 
     Public Sub Temp_Del()
-        ' Resume Next lets every step run even if an earlier one fails: Fa and Fo are declared
-        ' without New, and Kill raises an error when no .TMP file is left.
+        ' Resume Next lets every step run even if an earlier one fails: Fa and Fo stay Nothing
+        ' until a report is shown, and Kill raises an error when no .TMP file is left.
         On Error GoTo Err_Del
         F1.Hide()
         F2.Hide()

@@ -1,0 +1,75 @@
+''' <summary>
+''' The common steps of the tests: the main window, the folders, the licence date and the
+''' message boxes.
+''' </summary>
+Friend Module Helper
+    Private Main As FMain
+    ' The texts of the message boxes that the last Osu answered.
+    Friend Messages As New List(Of String)
+
+    ''' <summary>
+    ''' Opens a calculation form as its menu item does. Path is the build folder (ZUMEN.DAT,
+    ''' INIT.DAT, manual/), Pathf a fresh folder for the .TMP files; the start reads the
+    ''' settings.
+    ''' </summary>
+    Friend Function Hiraku(ByVal Name As String) As Form
+        If Main Is Nothing Then
+            Path = IO.Path.GetDirectoryName(New Uri(GetType(FMain).Assembly.CodeBase).LocalPath) & "/"
+            Pathf = IO.Path.Combine(IO.Path.GetTempPath(), "bankin-tests") & "/"
+            IO.Directory.CreateDirectory(Pathf)
+            Main = New FMain : Main.Show()
+        End If
+        For Each Menu As ToolStripMenuItem In Main.MenuStrip1.Items
+            For Each Item As ToolStripItem In Menu.DropDownItems
+                If Name.Equals(Item.Tag) Then Item.PerformClick() : Return Saigo(Name)
+            Next
+        Next
+        Return Nothing
+    End Function
+
+    ' The newest open form of that class.
+    Friend Function Saigo(ByVal Name As String) As Form
+        For I As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+            If Application.OpenForms(I).GetType().Name = Name Then Return Application.OpenForms(I)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Clicks the button. A timer keeps firing inside each message box's loop: it keeps the
+    ''' box's text in Messages and answers Yes (OK where that is the only button).
+    ''' </summary>
+    Friend Sub Osu(ByVal Button As Button)
+        Dim Timer As New Timer With {.Interval = 50}
+        Messages.Clear()
+        AddHandler Timer.Tick, AddressOf Kotaeru
+        Timer.Start()
+        Button.PerformClick()
+        Timer.Dispose()
+        Application.DoEvents()
+    End Sub
+
+    Private Sub Kotaeru(ByVal sender As Object, ByVal e As EventArgs)
+        For Each F As Form In Application.OpenForms
+            If F.GetType().Name.Contains("MessageBox") Then
+                For Each Field In F.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    If Field.FieldType Is GetType(String) AndAlso Field.GetValue(F) IsNot Nothing Then Messages.Add(Field.GetValue(F))
+                Next
+                F.DialogResult = DialogResult.Yes
+                Exit Sub
+            End If
+        Next
+    End Sub
+
+    ' The text of BANKIN.TMP, the report of the last 計算.
+    Friend Function Report() As String
+        Return IO.File.ReadAllText(Pathf & "BANKIN.TMP")
+    End Function
+
+    ' The number after "Name=" in the report.
+    Friend Function Atai(ByVal Name As String) As Double
+        Dim M = Text.RegularExpressions.Regex.Match(Report(), "\s" & Name & "=\s*(-?[0-9.]+)")
+        Assert.True(M.Success, Name & " is not in the report")
+        Return Val(M.Groups(1).Value)
+    End Function
+End Module
