@@ -59,6 +59,56 @@ Public Class FMain
         OpenForm = Nothing
     End Function
 
+    Private Sub SaveMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveMenu.Click
+        If File_S <> 1 Then
+            MsgBox("保存するデータがありません。計算してから保存して下さい。", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK Then FileCopy(Pathf & "SAVE.TMP", SaveFileDialog1.FileName)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the form that a saved file names and feeds it the saved values one at a time
+    ''' through its own Activated handler: a box with Index = its TabIndex and Cald = its text,
+    ''' radio group k with Index = nT + k and its flags in Cald, Caldr (and Caldrr); the pairs
+    ''' run to the end of the file.
+    ''' </summary>
+    Private Sub OpenMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OpenMenu.Click
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim Lines As New List(Of String)
+        FileOpen(1, OpenFileDialog1.FileName, OpenMode.Input)
+        Do While Not EOF(1)
+            Lines.Add(Trim(LineInput(1)))
+        Loop
+        FileClose(1)
+        Dim F As Form = Nothing
+        If Lines.Count > 2 Then F = OpenForm(Lines(0))
+        If F Is Nothing Then
+            MsgBox("計算フォームのデータではありません。", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        Dim nR As Short = Val(Lines(1)), nT As Short = Val(Lines(2)), R As Short = 0
+        ' Each group holds the flags of its buttons: the form's radio buttons shared among nR.
+        Do While F.Controls.Find("RadioButton" & (R + 1), True).Length > 0
+            R = R + 1
+        Loop
+        Dim Flags As Short = If(nR = 0, 0, R \ nR)
+        Dim Activated = GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For K As Short = 0 To nR - 1
+            Index = nT + K : Cald = Lines(3 + K * Flags) : Caldr = Lines(4 + K * Flags)
+            If Flags > 2 Then Caldrr = Lines(5 + K * Flags)
+            Activated.Invoke(F, {EventArgs.Empty})
+        Next K
+        For K As Short = 3 + nR * Flags To Lines.Count - 2 Step 2
+            Index = Val(Lines(K)) : Cald = Lines(K + 1)
+            Activated.Invoke(F, {EventArgs.Empty})
+        Next K
+    End Sub
+
+    Private Sub InitMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles InitMenu.Click
+        Fi.Show()
+    End Sub
+
     Private Sub ExitMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitMenu.Click
         Me.Close()
     End Sub

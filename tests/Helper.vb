@@ -3,9 +3,10 @@
 ''' message boxes.
 ''' </summary>
 Friend Module Helper
-    Private Main As FMain
+    Friend Main As FMain
     ' The texts of the message boxes that the last Osu answered.
     Friend Messages As New List(Of String)
+    Friend FileToChoose As String
 
     ''' <summary>
     ''' Opens a calculation form as its menu item does. Path is the build folder (ZUMEN.DAT,
@@ -40,26 +41,50 @@ Friend Module Helper
     ''' box's text in Messages and answers Yes (OK where that is the only button).
     ''' </summary>
     Friend Sub Osu(ByVal Button As Button)
+        Kotaenagara(AddressOf Button.PerformClick)
+    End Sub
+
+    ' Chooses a menu item the same way; a file dialog is answered with FileToChoose.
+    Friend Sub Erabu(ByVal Item As ToolStripMenuItem)
+        Kotaenagara(AddressOf Item.PerformClick)
+    End Sub
+
+    Private Sub Kotaenagara(ByVal Click As Action)
         Dim Timer As New Timer With {.Interval = 50}
         Messages.Clear()
         AddHandler Timer.Tick, AddressOf Kotaeru
         Timer.Start()
-        Button.PerformClick()
+        Click()
         Timer.Dispose()
         Application.DoEvents()
     End Sub
 
     Private Sub Kotaeru(ByVal sender As Object, ByVal e As EventArgs)
         For Each F As Form In Application.OpenForms
+            If F.GetType().FullName.Contains("CommonDialog") Then
+                ' A file dialog: types FileToChoose into its file name box and presses its button.
+                Dim Dialog = Field(F, "owner")
+                Field(Dialog, "fileNameComboBox").Text = FileToChoose
+                Field(Dialog, "openSaveButton").PerformClick()
+                Exit Sub
+            End If
             If F.GetType().Name.Contains("MessageBox") Then
-                For Each Field In F.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                    If Field.FieldType Is GetType(String) AndAlso Field.GetValue(F) IsNot Nothing Then Messages.Add(Field.GetValue(F))
+                For Each Member In F.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    If Member.FieldType Is GetType(String) AndAlso Member.GetValue(F) IsNot Nothing Then Messages.Add(Member.GetValue(F))
                 Next
                 F.DialogResult = DialogResult.Yes
                 Exit Sub
             End If
         Next
     End Sub
+
+    Private Function Field(ByVal Owner As Object, ByVal Name As String) As Object
+        Dim T As Type = Owner.GetType()
+        Do While T.GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) Is Nothing
+            T = T.BaseType
+        Loop
+        Return T.GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Owner)
+    End Function
 
     ' The text of BANKIN.TMP, the report of the last 計算.
     Friend Function Report() As String
