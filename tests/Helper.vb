@@ -7,6 +7,7 @@ Friend Module Helper
     ' The texts of the message boxes that the last Osu answered.
     Friend Messages As New List(Of String)
     Friend FileToChoose As String
+    Private Answered As Form
 
     ''' <summary>
     ''' Opens a calculation form as its menu item does. Path is the build folder (ZUMEN.DAT,
@@ -17,6 +18,7 @@ Friend Module Helper
         If Main Is Nothing Then
             Path = IO.Path.GetDirectoryName(New Uri(GetType(FMain).Assembly.CodeBase).LocalPath) & "/"
             Pathf = IO.Path.Combine(IO.Path.GetTempPath(), "bankin-tests") & "/"
+            If IO.Directory.Exists(Pathf) Then IO.Directory.Delete(Pathf, True)
             IO.Directory.CreateDirectory(Pathf)
             Main = New FMain : Main.Show()
         End If
@@ -51,7 +53,7 @@ Friend Module Helper
 
     Private Sub Kotaenagara(ByVal Click As Action)
         Dim Timer As New Timer With {.Interval = 50}
-        Messages.Clear()
+        Messages.Clear() : Answered = Nothing
         AddHandler Timer.Tick, AddressOf Kotaeru
         Timer.Start()
         Click()
@@ -61,19 +63,22 @@ Friend Module Helper
 
     Private Sub Kotaeru(ByVal sender As Object, ByVal e As EventArgs)
         For Each F As Form In Application.OpenForms
-            If F.GetType().FullName.Contains("CommonDialog") Then
-                ' A file dialog: types FileToChoose into its file name box and presses its button.
-                Dim Dialog = Field(F, "owner")
-                Field(Dialog, "fileNameComboBox").Text = FileToChoose
-                Field(Dialog, "openSaveButton").PerformClick()
-                Exit Sub
-            End If
             If F.GetType().Name.Contains("MessageBox") Then
                 For Each Member In F.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                     If Member.FieldType Is GetType(String) AndAlso Member.GetValue(F) IsNot Nothing Then Messages.Add(Member.GetValue(F))
                 Next
                 F.DialogResult = DialogResult.Yes
                 Exit Sub
+            End If
+        Next
+        For Each F As Form In Application.OpenForms
+            If F.GetType().FullName.Contains("CommonDialog") And F IsNot Answered Then
+                ' A file dialog: types FileToChoose into its file name box and presses its button
+                ' once this tick is over, so that a question it asks is answered by the next.
+                Dim Dialog = Field(F, "owner")
+                Field(Dialog, "fileNameComboBox").Text = FileToChoose
+                F.BeginInvoke(New Action(AddressOf Field(Dialog, "openSaveButton").PerformClick))
+                Answered = F
             End If
         Next
     End Sub
