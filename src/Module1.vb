@@ -1368,16 +1368,16 @@ Err_Del:
     End Sub
 
     Public Sub DXFKakidashi()
-        ' With Outp_d 0 the result is only previewed in Fd. Otherwise convert.exe from the program
-        ' folder gets the BANKIN0.tmp path and Thick as arguments, and WaitForExit holds this
-        ' thread until it ends.
+        ' With Outp_d 0 the result is only previewed in Fd, shown anew to list this output's files.
+        ' Otherwise convert.exe from the program folder gets the BANKIN0.TMP path and Thick as
+        ' arguments, and WaitForExit holds this thread until it ends.
         If Outp_d = 0 Then
-            Fd.Show()
+            Fd.Hide() : Fd.Show()
             Exit Sub
         End If
         Dim p As New System.Diagnostics.Process '新しいプロセスを作成
         p.StartInfo.FileName = Module1.Path & "convert.exe"
-        p.StartInfo.Arguments = Module1.Pathf & "BANKIN0.tmp " & Thick
+        p.StartInfo.Arguments = Module1.Pathf & "BANKIN0.TMP " & Thick
         p.Start()
         p.WaitForExit()
         p.Close()

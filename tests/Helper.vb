@@ -91,6 +91,21 @@ Friend Module Helper
         Return T.GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Owner)
     End Function
 
+    ''' <summary>
+    ''' Presses 計算; Shutsuryoku then presses ﾃﾞｰﾀ出力 behind the licence check, which lets a
+    ''' test pass by setting Kigen, the time until which output is allowed, and returns the DXF.
+    ''' </summary>
+    Friend Sub Keisan(ByVal F As Form)
+        Osu(F.Controls.Find("Button1", True)(0))
+    End Sub
+
+    Friend Function Shutsuryoku(ByVal F As Form) As String
+        Kigen = Now.AddHours(1)
+        Osu(F.Controls.Find("Button3", True)(0))
+        Kigen = Nothing
+        Return IO.File.ReadAllText(Pathf & "BANKIN0.TMP")
+    End Function
+
     ' The text of BANKIN.TMP, the report of the last 計算.
     Friend Function Report() As String
         Return IO.File.ReadAllText(Pathf & "BANKIN.TMP")
