@@ -93,15 +93,14 @@ Public Class FMain
             R = R + 1
         Loop
         Dim Flags As Short = If(nR = 0, 0, R \ nR)
-        Dim Activated = GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         For K As Short = 0 To nR - 1
             Index = nT + K : Cald = Lines(3 + K * Flags) : Caldr = Lines(4 + K * Flags)
             If Flags > 2 Then Caldrr = Lines(5 + K * Flags)
-            Activated.Invoke(F, {EventArgs.Empty})
+            Kasseika(F)
         Next K
         For K As Short = 3 + nR * Flags To Lines.Count - 2 Step 2
             Index = Val(Lines(K)) : Cald = Lines(K + 1)
-            Activated.Invoke(F, {EventArgs.Empty})
+            Kasseika(F)
         Next K
     End Sub
 

@@ -83,6 +83,14 @@ Module Module1
         Fc.Show()
     End Sub
 
+    ''' <summary>
+    ''' Runs the form's Activated handler, which takes Index and Cald, without waiting for the
+    ''' window system to activate the form again.
+    ''' </summary>
+    Public Sub Kasseika(ByVal F As Form)
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {EventArgs.Empty})
+    End Sub
+
     Public Sub CalCheck()
         '計算確認メッセージ
         Beep()

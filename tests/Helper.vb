@@ -51,7 +51,7 @@ Friend Module Helper
         Kotaenagara(AddressOf Item.PerformClick)
     End Sub
 
-    Private Sub Kotaenagara(ByVal Click As Action)
+    Friend Sub Kotaenagara(ByVal Click As Action)
         Dim Timer As New Timer With {.Interval = 50}
         Messages.Clear() : Answered = Nothing
         AddHandler Timer.Tick, AddressOf Kotaeru
@@ -112,7 +112,7 @@ Friend Module Helper
     End Function
 
     ' The number after "Name=" in the report.
-    Friend Function Atai(ByVal Name As String) As Double
+    Friend Function Suuchi(ByVal Name As String) As Double
         Dim M = Text.RegularExpressions.Regex.Match(Report(), "\s" & Name & "=\s*(-?[0-9.]+)")
         Assert.True(M.Success, Name & " is not in the report")
         Return Val(M.Groups(1).Value)

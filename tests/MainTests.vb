@@ -16,9 +16,9 @@ Public Class MainTests
         ' A frustum of slant L develops into a ring of radii R1 and R2 = r2 L / (r2 - r1).
         Dim L As Double = Math.Sqrt(300 ^ 2 + 100 ^ 2)
         Dim R2 As Double = 200 * L / 100, R1 As Double = 100 * L / 100
-        Assert.Equal(R1, Atai("R1"), 1)
-        Assert.Equal(R2, Atai("R2"), 1)
-        Assert.Equal(Math.PI * (100 + 200) * L / 100, Atai("Area"), 0)
+        Assert.Equal(R1, Suuchi("R1"), 1)
+        Assert.Equal(R2, Suuchi("R2"), 1)
+        Assert.Equal(Math.PI * (100 + 200) * L / 100, Suuchi("Area"), 0)
         F.Close()
     End Sub
 
