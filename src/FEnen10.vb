@@ -168,7 +168,7 @@ Public Class FEnen10
         ' The nozzle trace runs from Zu_Ty to Zu_Ty + Ly along the offset-side generator and must
         ' lie between the slant lengths Ryousen1 and Ryousen2 of the two rims.
         If Zu_Ty < Ryousen1 Or Zu_Ty + Ly > Ryousen2 Then
-            MsgBox("計算エラー。正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
+            Temp_Del() : MsgBox("計算エラー。正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
             TxtD1.Focus()
             Exit Sub
         End If

@@ -112,7 +112,7 @@ Public Class FEnen14
         ' The footprint, from Cx to Cx + TTT on the slant, must lie between the two pattern radii.
         ' This exit bypasses L1, so no file is written and CC keeps its previous value.
         If Cx < Ryousen1 Or (Cx + TTT) > Ryousen2 Then
-            MsgBox("計算エラー。正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
+            Temp_Del() : MsgBox("計算エラー。正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
             TxtD1.Focus()
             Exit Sub
         End If

@@ -179,8 +179,9 @@ Public Class FEnen4
             Area2 = Area2 + (XX(1, I + 1) - XX(1, I)) * _
                             (YY(1, I) + (YY(1, I + 1) - YY(1, I)) / 2)
         Next
-        ' Doubled because the plate is symmetric about its axis.
-        Area2 = Area2 * 2
+        ' The plate's X runs negative, so the sum is too; doubled because the plate is symmetric
+        ' about its axis.
+        Area2 = Math.Abs(Area2) * 2
 
         Area = Area2
         Call WeigthCalc()

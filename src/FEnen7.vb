@@ -118,7 +118,7 @@ Public Class FEnen7
         ' Rejects a nozzle whose intersection length M1 reaches past either arc of the developed
         ' sector.
         If Xx2 < Ryousen1 Or Xx2 + M1 > Ryousen2 Then
-            MsgBox("計算エラー。正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
+            Temp_Del() : MsgBox("計算エラー。正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
             TxtD1.Focus()
             Exit Sub
         End If

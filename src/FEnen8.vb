@@ -28,6 +28,8 @@ Public Class FEnen8
         Dim Nos As String
         Dim Nod As Double
 
+        ' The arrays below are sized by SEPA, so it is read first.
+        SEPA = Val(TxtS.Text)
         'ｼｮｷ ｶ
         ReDim LENG(1, SEPA)
         ReDim WIDE(1, SEPA)
@@ -150,7 +152,7 @@ Public Class FEnen8
         ' outer arcs. Otherwise nothing is drawn or written.
         If WaA < Ryousen1 Or WaA + ZV > Ryousen2 Then
 
-            MsgBox("計算エラー。正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
+            Temp_Del() : MsgBox("計算エラー。正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
             Me.TxtD1.Focus()
             Exit Sub
         End If

@@ -68,7 +68,7 @@ Public Class FEnen9
         ' The nozzle footprint Zs to Zs + Hp2 must lie between the two slant ends. Otherwise
         ' nothing is computed or written.
         If Zs < Ryousen1 Or Zs + Hp2 > Ryousen2 Then
-            MsgBox("計算エラー。正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
+            Temp_Del() : MsgBox("計算エラー。正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
             TxtD1.Focus()
             Exit Sub
         End If

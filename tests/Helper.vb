@@ -8,6 +8,7 @@ Friend Module Helper
     Friend Messages As New List(Of String)
     Friend FileToChoose As String
     Private Answered As Form
+    Private Ayamari As New List(Of Exception)
 
     ''' <summary>
     ''' Opens a calculation form as its menu item does. Path is the build folder (ZUMEN.DAT,
@@ -20,11 +21,16 @@ Friend Module Helper
             Pathf = IO.Path.Combine(IO.Path.GetTempPath(), "bankin-tests") & "/"
             If IO.Directory.Exists(Pathf) Then IO.Directory.Delete(Pathf, True)
             IO.Directory.CreateDirectory(Pathf)
+            ' An exception in a window's own events (a paint) is kept for the click that caused it.
+            AddHandler Application.ThreadException, Sub(Sender, E) Ayamari.Add(E.Exception)
             Main = New FMain : Main.Show()
         End If
         For Each Menu As ToolStripMenuItem In Main.MenuStrip1.Items
             For Each Item As ToolStripItem In Menu.DropDownItems
-                If Name.Equals(Item.Tag) Then Item.PerformClick() : Return Saigo(Name)
+                If Name.Equals(Item.Tag) Then
+                    Item.PerformClick()
+                    Return Saigo(Name)
+                End If
             Next
         Next
         Return Nothing
@@ -53,12 +59,21 @@ Friend Module Helper
 
     Friend Sub Kotaenagara(ByVal Click As Action)
         Dim Timer As New Timer With {.Interval = 50}
-        Messages.Clear() : Answered = Nothing
+        Messages.Clear() : Answered = Nothing : Ayamari.Clear()
         AddHandler Timer.Tick, AddressOf Kotaeru
         Timer.Start()
-        Click()
-        Timer.Dispose()
-        Application.DoEvents()
+        Try
+            Click()
+        Finally
+            Timer.Dispose()
+            Application.DoEvents()
+        End Try
+        If Ayamari.Count > 0 Then Throw New Exception("exception in a window's event", Ayamari(0))
+    End Sub
+
+    ' Moves the focus off the box, as a user does after typing into it.
+    Friend Sub Hanareru(ByVal Box As Control)
+        Kotaenagara(Sub() GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, {EventArgs.Empty}))
     End Sub
 
     Private Sub Kotaeru(ByVal sender As Object, ByVal e As EventArgs)
@@ -116,5 +131,29 @@ Friend Module Helper
         Dim M = Text.RegularExpressions.Regex.Match(Report(), "\s" & Name & "=\s*(-?[0-9.]+)")
         Assert.True(M.Success, Name & " is not in the report")
         Return Val(M.Groups(1).Value)
+    End Function
+
+    ''' <summary>
+    ''' The numbers after the row key No on the first such row below the report line that
+    ''' holds Title.
+    ''' </summary>
+    Friend Function Gyou(ByVal Title As String, ByVal No As String) As Double()
+        Dim Lines() As String = Report().Split(CChar(vbLf))
+        Dim I As Integer = Array.FindIndex(Lines, Function(L) L.Contains(Title))
+        Assert.True(I >= 0, Title & " is not in the report")
+        For I = I + 1 To Lines.Length - 1
+            Dim Words() As String = Lines(I).Split(New Char() {" "c, CChar(vbCr)}, StringSplitOptions.RemoveEmptyEntries)
+            If Words.Length > 1 AndAlso Words(0) = No Then Return Words.Skip(1).Select(Function(W) Val(W)).ToArray()
+        Next
+        Throw New Xunit.Sdk.XunitException("row " & No & " is not under " & Title)
+    End Function
+
+    ' The number of entities of that kind in the DXF, of that line type where one is given.
+    Friend Function Kazu(ByVal Dxf As String, ByVal Entity As String, Optional ByVal LineType As String = "") As Integer
+        Dim Count As Integer = 0
+        For Each M As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(Dxf, "\r\n" & Entity & "\r\n  8\r\n[^\r]*\r\n(  6\r\n([^\r]*)\r\n)*")
+            If LineType = "" OrElse M.Groups(2).Captures.Cast(Of Text.RegularExpressions.Capture).Any(Function(C) C.Value = LineType) Then Count += 1
+        Next
+        Return Count
     End Function
 End Module
