@@ -31,6 +31,7 @@ Public Class FEnkaku
         ReDim HXX(3, Sepa + 6), HYY(3, Sepa + 6)
         Dim JHX(Sepa + 6), JHY(Sepa + 6) As Double
         Call Start()
+        II = 0
         Call DXF_Kaishi()
         Layer = "0-0"
 

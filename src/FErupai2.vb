@@ -255,6 +255,7 @@ Err_Button1_Click:
         ReDim HLENG(0, Sepa)
         ReDim HWIDE(0, Sepa)
         Call Start()
+        II = 0
         Call DXF_Kaishi()
         Layer = "0-0"
         For S = 0 To Sepa - 1

@@ -499,6 +499,7 @@ BANKIERR:
         ReDim AC(3, Sepa / 2 + 4), BC(3, Sepa / 2 + 4), HXX(0, Sepa + 5), HYY(0, Sepa + 5)
 
         Call Start()
+        II = 0
         Call DXF_Kaishi()
         Layer = "0-0"
         For L = 0 To 3

@@ -685,6 +685,7 @@ display_error:
         ReDim HXX(0, Module1.Sepa + 5) ' Angleb+5
         ReDim HYY(0, Module1.Sepa + 5) ' Angleb+5
         Call Start()
+        II = 0
         Call DXF_Kaishi()
 
         Layer = "0-0"

@@ -231,9 +231,9 @@ Err_:
         ReDim Xa(Sepa / 2), Xb(Sepa / 2) : ReDim Ya(Sepa / 2), Yb(Sepa / 2)  'DXF
 
         Start()
+        II = 0
         DXF_Kaishi()
         Dim n As Short
-        II = 0
         'layer.FG
         Layer = "0-0"
 

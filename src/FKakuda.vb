@@ -118,9 +118,10 @@ Public Class FKakuda
                 SL(2 * i + 1) = Math.Sqrt((Zza(1, i + 1) - Zza(0, i)) ^ 2 + (Xza(1, i + 1) - Xza(0, i)) ^ 2 + (Yza(1, i + 1) - Yza(0, i)) ^ 2)
             End If
         Next i
-        ' k1 and k2 go to the triangulation as edge step lengths and are printed as DL1/DL2.
-        k1 = Math.Sqrt((R1 * 3.14159265358979 / 2) ^ 2 + (B2 - B1) ^ 2) / Sepa
-        k2 = Math.Sqrt((R2 * 3.14159265358979 / 2 + R1 + A1 - R2) ^ 2 + (B2 - B1) ^ 2) / Sepa
+        ' k1 and k2 go to the triangulation as edge step lengths and are printed as DL1/DL2: each
+        ' contour's whole length, arc and straight run, with the rise B2 - B1, over Sepa steps.
+        k1 = Math.Sqrt(DLL1 ^ 2 + (B2 - B1) ^ 2) / Sepa
+        k2 = Math.Sqrt(DLL2 ^ 2 + (B2 - B1) ^ 2) / Sepa
 
         '展開長さ計算
         XX(0, 0) = 0

@@ -617,6 +617,7 @@ Err_Rtn:
         ReDim HYY(3, Sepa / 4 + 3)
 
         Call Start()
+        II = 0
         Call DXF_Kaishi()
 
         Layer = "0-0"                                                   ' レイヤー名
