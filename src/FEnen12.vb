@@ -75,7 +75,7 @@ Public Class FEnen12
         If L2 <= 0 Then
 
             Beep()
-            MsgBox("幅Wは幅Bより大きくしてください。！！！　再入力して下さい。")
+            Temp_Del() : MsgBox("幅Wは幅Bより大きくしてください。！！！　再入力して下さい。")
             TxtW.Text = ""
             TxtW.Focus()
             Exit Sub

@@ -104,7 +104,7 @@ Public Class FEnen15
         '幅　ＱＣ
         If O2 <= 0 Then
             Beep()
-            MsgBox("幅Vは幅Aより大きくしてください。！！！　再入力して下さい。")
+            Temp_Del() : MsgBox("幅Vは幅Aより大きくしてください。！！！　再入力して下さい。")
             TxtV.Text = ""
             TxtV.Focus()
             Exit Sub
@@ -113,7 +113,7 @@ Public Class FEnen15
         '幅　ＱＣ
         If O1 <= 0 Then
             Beep()
-            MsgBox("幅Wは幅Bより大きくしてください。！！！　再入力して下さい。")
+            Temp_Del() : MsgBox("幅Wは幅Bより大きくしてください。！！！　再入力して下さい。")
             TxtW.Text = ""
             TxtW.Focus()
             Exit Sub

@@ -112,7 +112,7 @@ Public Class FKakusu2
         ' written.
         If DA < 0 Or DB < 0 Then
             Beep()
-            MsgBox("半径Ｒ２は口径の1/2未満としてください。！！！　再入力して下さい。")
+            Temp_Del() : MsgBox("半径Ｒ２は口径の1/2未満としてください。！！！　再入力して下さい。")
             TxtR2.Text = ""
             TxtR2.Focus()
             Exit Sub
@@ -121,13 +121,13 @@ Public Class FKakusu2
         ' The outlet half-width B / 2 must stay below Y3, and below Y4 further down. Otherwise
         ' ENSOTO is called and the run stops before any file is written.
         If Val(TxtB.Text) / 2 >= Y3 Then
-            ENSOTO()
+            Temp_Del() : ENSOTO()
             TxtY1.Focus()
             Exit Sub
         End If
 
         If Val(TxtB.Text) / 2 >= Y4 Then
-            ENSOTO()
+            Temp_Del() : ENSOTO()
             TxtY2.Focus()
             Exit Sub
         End If

@@ -280,4 +280,26 @@ Public Class ElbowFormsTests
         Assert.Equal(2, Kazu(Dxf, "LINE"))
         F.Close()
     End Sub
+
+    <Fact>
+    Public Sub InputChecksRefuseWrongAnglesAndOutputBeforeCalculation()
+        ' A tilt outside 0° to 90° is refused and set to 0.
+        Dim F As FErupai3 = Hiraku("FErupai3")
+        F.TxtC.Text = "120"
+        Hanareru(F.TxtC)
+        Assert.Contains("0°～90°の範囲で入力。！！！", Messages)
+        Assert.Equal("0", F.TxtC.Text)
+        ' At start nothing is calculated: data output says so and writes nothing.
+        CC = 0
+        IO.File.Delete(Pathf & "BANKIN0.TMP")
+        Kigen = Now.AddHours(1)
+        Try
+            Osu(F.Button3)
+        Finally
+            Kigen = Nothing
+        End Try
+        Assert.Contains("計算されてないため出力しません。", Messages)
+        Assert.False(IO.File.Exists(Pathf & "BANKIN0.TMP"))
+        F.Close()
+    End Sub
 End Class

@@ -116,8 +116,11 @@ Friend Module Helper
 
     Friend Function Shutsuryoku(ByVal F As Form) As String
         Kigen = Now.AddHours(1)
-        Osu(F.Controls.Find("Button3", True)(0))
-        Kigen = Nothing
+        Try
+            Osu(F.Controls.Find("Button3", True)(0))
+        Finally
+            Kigen = Nothing
+        End Try
         Return IO.File.ReadAllText(Pathf & "BANKIN0.TMP")
     End Function
 

@@ -11,8 +11,9 @@ Public Class MainTests
     <Fact>
     Public Sub DataOutputIsRefusedWithoutRegistration()
         Dim F As FEnen1 = Hiraku("FEnen1")
-        F.TxtD1.Text = "200" : F.TxtD2.Text = "400" : F.TxtH.Text = "300" : F.TxtT.Text = "2"
+        F.TxtD1.Text = "100" : F.TxtD2.Text = "200" : F.TxtH.Text = "150" : F.TxtT.Text = "2"
         Osu(F.Button1)
+        Kigen = Nothing
         Kill(Pathf & "BANKIN*.TMP")
         Osu(F.Button3)
         Assert.Contains("ユーザー登録されていないため、データ出力はできません。", Messages)
