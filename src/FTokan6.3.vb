@@ -234,7 +234,7 @@ Partial Public Class FTokan6
 
     End Sub
 
-    Private Sub TxtT_LostFocus1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtT_LostFocus1(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtT.LostFocus
         Atai = TxtT.Text
         Go_Calc()
         TxtT.Text = Atai
@@ -278,7 +278,7 @@ Partial Public Class FTokan6
         Calc()   ''計算機呼び出し　「S」
     End Sub
 
-    Private Sub Label4_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label4_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label18.Click
         Index = TxtT.TabIndex
         Cald = TxtT.Text
         Calc()   ''計算機呼び出し　「T」
