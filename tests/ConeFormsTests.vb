@@ -3,10 +3,6 @@
 ''' t = 0 the patterns are those of the sizes themselves, which the tests work out on their own.
 ''' </summary>
 Public Class ConeFormsTests
-    Private Shared Function Slant(ByVal Run As Double, ByVal Rise As Double) As Double
-        Return Math.Sqrt(Run ^ 2 + Rise ^ 2)
-    End Function
-
     <Fact>
     Public Sub FEnen1_FrustumRing()
         Dim F As FEnen1 = Hiraku("FEnen1")

@@ -3,10 +3,6 @@
 ''' does, with t = 0 where the sizes are the pattern's own.
 ''' </summary>
 Public Class ElbowFormsTests
-    Private Shared Function Slant(ByVal Run As Double, ByVal Rise As Double) As Double
-        Return Math.Sqrt(Run ^ 2 + Rise ^ 2)
-    End Function
-
     <Fact>
     Public Sub FEbi1_LobsterBackElbow()
         Dim F As FEbi1 = Hiraku("FEbi1")

@@ -151,6 +151,11 @@ Friend Module Helper
         Throw New Xunit.Sdk.XunitException("row " & No & " is not under " & Title)
     End Function
 
+    ' The length of a line that runs Run across and Rise up.
+    Friend Function Slant(ByVal Run As Double, ByVal Rise As Double) As Double
+        Return Math.Sqrt(Run ^ 2 + Rise ^ 2)
+    End Function
+
     ' The number of entities of that kind in the DXF, of that line type where one is given.
     Friend Function Kazu(ByVal Dxf As String, ByVal Entity As String, Optional ByVal LineType As String = "") As Integer
         Dim Count As Integer = 0
