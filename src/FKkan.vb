@@ -381,7 +381,7 @@ Err_Renamed:
     End Sub
 
     Private Sub FKkan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' The sketch image loads from manual\kkan.gif under Path, while the report files go under
+        ' The sketch image loads from manual/kkan.gif under Path, while the report files go under
         ' Pathf.
         Me.PictureBox1.Image = Image.FromFile(Path & "manual/kkan.gif")
         TxtS.Text = TxtSg : TxtT.Text = TxtTg

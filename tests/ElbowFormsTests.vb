@@ -200,7 +200,7 @@ Public Class ElbowFormsTests
         ' The divisions of the round end add up to its girth.
         Dim Girth As Double = 0
         For I As Integer = 0 To 15
-            Girth += Val(Text.RegularExpressions.Regex.Match(Report(), "L2\(" & I & "\) =([0-9.]+)").Groups(1).Value)
+            Girth += Ato("L2(" & I & ")")
         Next
         Assert.Equal(Math.PI * 200, Girth, 1.0)
         Dim Dxf As String = Shutsuryoku(F)
@@ -230,7 +230,7 @@ Public Class ElbowFormsTests
         ' axis ends r1 - Sqrt(r1² - y²) short of the tangent plane.
         Assert.Equal(300 - Math.Sqrt(300 ^ 2 - 100 ^ 2), Gyou("枝管データ", 4)(1), 1)
         Assert.Equal(300, Gyou("枝管データ", 12)(1), 1)
-        Assert.Equal(Math.PI * 600, Val(Text.RegularExpressions.Regex.Match(Report(), "円周長 \(mm\)\s+([0-9.]+)").Groups(1).Value), 1)
+        Assert.Equal(Math.PI * 600, Ato("円周長 (mm)"), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(39, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
@@ -242,7 +242,7 @@ Public Class ElbowFormsTests
         F.TxtD.Text = "600" : F.TxtA.Text = "200" : F.TxtB.Text = "150" : F.TxtS.Text = "16" : F.TxtT.Text = "0"
         Keisan(F)
         ' The branch reaches A = 200 into the main (radius 300) from the tangent plane.
-        Assert.Equal(300 * Math.Acos(100 / 300), Val(Text.RegularExpressions.Regex.Match(Report(), "開口部円弧長さ \(mm\)\s+([0-9.]+)").Groups(1).Value), 1)
+        Assert.Equal(300 * Math.Acos(100 / 300), Ato("開口部円弧長さ (mm)"), 1)
         Assert.Equal(Math.Sqrt(300 ^ 2 - 100 ^ 2), Gyou("枝管データ", 0)(1) - Gyou("枝管データ", 16)(1), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(27, Kazu(Dxf, "LINE", "CONTINUOUS"))

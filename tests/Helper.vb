@@ -71,6 +71,13 @@ Friend Module Helper
         If Ayamari.Count > 0 Then Throw New Exception("exception in a window's event", Ayamari(0))
     End Sub
 
+    ' The number that follows Title in the report, after spaces and an "=" where there is one.
+    Friend Function Ato(ByVal Title As String) As Double
+        Dim M = Text.RegularExpressions.Regex.Match(Report(), Text.RegularExpressions.Regex.Escape(Title) & "\s*=?\s*(-?[0-9.]+)")
+        Assert.True(M.Success, Title & " is not in the report")
+        Return Val(M.Groups(1).Value)
+    End Function
+
     ' Moves the focus off the box, as a user does after typing into it.
     Friend Sub Hanareru(ByVal Box As Control)
         Kotaenagara(Sub() GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, {EventArgs.Empty}))

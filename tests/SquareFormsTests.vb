@@ -186,7 +186,7 @@ Public Class SquareFormsTests
         Dim F As FTokan4 = Hiraku("FTokan4")
         F.TxtD1.Text = "300" : F.TxtD2.Text = "200" : F.TxtD3.Text = "250" : F.TxtH.Text = "300" : F.TxtS.Text = "16" : F.TxtT.Text = "0"
         Keisan(F)
-        Assert.Equal(Math.PI * 300, Val(Text.RegularExpressions.Regex.Match(Report(), "円周長 \(mm\)\s+([0-9.]+)").Groups(1).Value), 1)
+        Assert.Equal(Math.PI * 300, Ato("円周長 (mm)"), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(1, Kazu(Dxf, "ARC"))
         Assert.Equal(38, Kazu(Dxf, "LINE", "CONTINUOUS"))
@@ -198,7 +198,7 @@ Public Class SquareFormsTests
         Dim F As FTokan5 = Hiraku("FTokan5")
         F.TxtD.Text = "300" : F.TxtA.Text = "150" : F.TxtB.Text = "100" : F.TxtL.Text = "300" : F.TxtC.Text = "90" : F.TxtS.Text = "16" : F.TxtT.Text = "0"
         Keisan(F)
-        Assert.Equal(Math.PI * 300, Val(Text.RegularExpressions.Regex.Match(Report(), "円周長 \(mm\)\s+([0-9.]+)").Groups(1).Value), 1)
+        Assert.Equal(Math.PI * 300, Ato("円周長 (mm)"), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(76, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
