@@ -372,8 +372,8 @@ Timerr:
         End If
 
 
-        ReDim Xb(Sepa)
-        ReDim Yb(Sepa)
+        ReDim Xa(Sepa), Xb(Sepa)
+        ReDim Ya(Sepa), Yb(Sepa)
 
         'スタート
 

@@ -1019,6 +1019,7 @@ E_BTN:
         '=====================================================================
 
         KEIJYOU()
+        CC = 0  ' The preview has taken the pattern's arrays: ﾃﾞｰﾀ出力 waits for the next 計算.
 
     End Sub
 

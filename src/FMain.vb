@@ -46,12 +46,14 @@ Public Class FMain
     End Sub
 
     ''' <summary>
-    ''' Creates and shows the calculation form of that class name; Nothing when no menu names it.
+    ''' Creates and shows the calculation form of that class name, not yet calculated (CC = 0);
+    ''' Nothing when no menu names it.
     ''' </summary>
     Friend Function OpenForm(ByVal Name As String) As Form
         For I As Short = 0 To Keisan.GetUpperBound(0)
             If Keisan(I, 1) = Name Then
                 OpenForm = Activator.CreateInstance(Type.GetType("bankin." & Name))
+                CC = 0
                 OpenForm.Show()
                 Exit Function
             End If

@@ -279,23 +279,24 @@ Public Class ElbowFormsTests
 
     <Fact>
     Public Sub InputChecksRefuseWrongAnglesAndOutputBeforeCalculation()
-        ' A tilt outside 0° to 90° is refused and set to 0.
+        ' Data output needs the form's own calculation: a form just opened from the menu has none,
+        ' though another form was calculated, and the shape preview replaces the pattern.
+        Dim K As FKakuma1 = Hiraku("FKakuma1")
+        K.TxtX1.Text = "260" : K.TxtX2.Text = "200" : K.TxtY1.Text = "180" : K.TxtY2.Text = "220" : K.TxtD.Text = "250" : K.TxtH.Text = "350" : K.TxtS.Text = "16" : K.TxtT.Text = "4"
+        Keisan(K)
         Dim F As FErupai3 = Hiraku("FErupai3")
+        For Each G As Form In {F, K}
+            If G Is K Then Keisan(K) : Kotaenagara(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(K.PictureBox1, {EventArgs.Empty}))
+            IO.File.Delete(Pathf & "BANKIN0.TMP")
+            Assert.Throws(Of IO.FileNotFoundException)(Function() Shutsuryoku(G))
+            Assert.Contains("計算されてないため出力しません。", Messages)
+        Next
+        K.Close()
+        ' A tilt outside 0° to 90° is refused and set to 0.
         F.TxtC.Text = "120"
         Hanareru(F.TxtC)
         Assert.Contains("0°～90°の範囲で入力。！！！", Messages)
         Assert.Equal("0", F.TxtC.Text)
-        ' At start nothing is calculated: data output says so and writes nothing.
-        CC = 0
-        IO.File.Delete(Pathf & "BANKIN0.TMP")
-        Kigen = Now.AddHours(1)
-        Try
-            Osu(F.Button3)
-        Finally
-            Kigen = Nothing
-        End Try
-        Assert.Contains("計算されてないため出力しません。", Messages)
-        Assert.False(IO.File.Exists(Pathf & "BANKIN0.TMP"))
         F.Close()
     End Sub
 End Class
