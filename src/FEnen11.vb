@@ -142,6 +142,9 @@ Public Class FEnen11
 
             End If
 
+            ' The first of the two copies of a crossing closes the run before it, so it stays on
+            ' that side: A=2π after points below the axis, A=0 after points above.
+            If i > 0 And Theta(i + 1) = Theta(i) And G > 0.001 And Wk < 0.001 And Wk > -0.001 Then A = If(Y + D1 / 2 * Math.Sin(Theta(i - 1)) < 0, 2 * Math.PI, 0)
             ' A rim point on the positive X axis whose next point drops below it is forced to A=2π
             ' and stored in Flag1. One whose next point rises is forced to A=0 and stored in
             ' Flag2, but not at i=0. The ±0.001 band absorbs rounding of the inserted angles.

@@ -97,7 +97,7 @@ Public Class FEnen12
         ' Results come back in Ans1..Ans4 and are copied right after each call.
         Call Zahyou_Keisan2(L2 / 2, Thet(0), L0(1), 0, 0, 0)
         XX(0, 2) = Ans1 : YY(0, 2) = Ans2
-        Area = Ans4 * 2
+        Area = Ans4
         Lzah = Ans3
 
         XX(1, 0) = 0 : YY(1, 0) = 0
@@ -105,7 +105,7 @@ Public Class FEnen12
 
         Call Zahyou_Keisan2(L2 / 2, Thet(0), L0(2), 0, 0, 0)
         XX(1, 2) = Ans1 : YY(1, 2) = Ans2
-        Area = Ans4 * 2
+        Area = Area + Ans4
         Lzah = Ans3
 
         XX(2, 0) = 0 : YY(2, 0) = 0
@@ -113,14 +113,14 @@ Public Class FEnen12
 
         Call Zahyou_Keisan2(L2 / 2, Thet(1), L0(3), 0, 0, 0)
         XX(2, 2) = Ans1 : YY(2, 2) = Ans2
-        Area = Area + Ans4 * 2
+        Area = Area + Ans4
 
         XX(3, 0) = 0 : YY(3, 0) = 0
         XX(3, 1) = L2 / 2 : YY(3, 1) = 0
 
         Call Zahyou_Keisan2(L2 / 2, Thet(1), L0(4), 0, 0, 0)
         XX(3, 2) = Ans1 : YY(3, 2) = Ans2
-        Area = Area + Ans4 * 2
+        Area = Area + Ans4
 
         '1サイクル目
 

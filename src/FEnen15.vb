@@ -152,7 +152,7 @@ Public Class FEnen15
 
         Call Zahyou_Keisan2(O1, LL(1, 2), LL(1, 3), 0, 0, 0)          '(１－２)部
         XXX = Ans3
-        Area = Ans4
+        Area = Area + Ans4
         XX(1, 2) = O1 - Ans1
         YY(1, 2) = Ans2
         Call Zahyou_Keisan2(LL(1, 2), LL(1, 1), O2, -XXX, 0, 0)         '(２－３)部
@@ -895,7 +895,7 @@ ErrorTrap:
         Call Calc()
     End Sub
 
-    Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label10.Click
         Index = TxtB.TabIndex
         Cald = TxtB.Text
         Call Calc()
@@ -985,7 +985,7 @@ ErrorTrap:
         TxtW.Text = Atai
     End Sub
 
-    Private Sub TxtB_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtB_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtB.LostFocus
         Atai = TxtB.Text
         Call Go_Calc()
         TxtB.Text = Atai
@@ -1018,7 +1018,7 @@ ErrorTrap:
         MFlag = 2 : Call Go_Massage() : TxtMassage.Text = Massage
     End Sub
 
-    Private Sub TxtB_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TxtB_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TxtB.MouseMove
         MFlag = 2 : Call Go_Massage() : TxtMassage.Text = Massage
     End Sub
 
@@ -1038,7 +1038,7 @@ ErrorTrap:
         MFlag = 1 : Call Go_Massage() : TxtMassage.Text = Massage
     End Sub
 
-    Private Sub Label3_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Label3_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label10.MouseMove
         MFlag = 1 : Call Go_Massage() : TxtMassage.Text = Massage
     End Sub
 

@@ -75,7 +75,7 @@ Public Class FEnen4
         ' cutting plane lies.
         D1a = ddr - 2 * (ddr - Val(TxtL.Text))
         Dim Lengc2 As Double
-        Lengc2 = D1a * Math.PI
+        Lengc2 = ddr * Math.PI
         ' Apex height above the large end: the slope Ht / ((ddr - Dd1) / 2) times ddr / 2. For
         ' example, Ht 100, ddr 400 and Dd1 200 give 200.
         Hb = Ht / ((ddr - Dd1) / 2) * (ddr / 2)

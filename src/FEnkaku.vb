@@ -548,9 +548,8 @@ Err_Dxf:
 
         Area1 = 0
         For CC = 0 To Sepa - 1
-            ' Trapezoid rule over the developed rim. Int(CC / (Sepa / 4)) picks the step length of
-            ' the quarter CC falls in. Example, Sepa = 12: CC 0–2 use 0, 3–5 use 1, 9–11 use 3.
-            Area1 = Area1 + DDD11(Int(CC / (Sepa / 4))) * (WIDE(0, CC) + (WIDE(0, CC + 1) - WIDE(0, CC)) / 2)
+            ' Trapezoid rule over the developed rim, stepping between the mirrored stations.
+            Area1 = Area1 + (LENG(0, CC + 1) - LENG(0, CC)) * (WIDE(0, CC) + (WIDE(0, CC + 1) - WIDE(0, CC)) / 2)
         Next CC
         Area = Area1
         Call WeigthCalc()

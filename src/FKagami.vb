@@ -421,7 +421,7 @@ Err_:
         Atai = TxtT.Text : Call Go_Calc() : TxtT.Text = Atai
     End Sub
 
-    Private Sub TxtX_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtX_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtX.LostFocus
         Atai = TxtX.Text : Call Go_Calc() : TxtX.Text = Atai
     End Sub
 
@@ -452,7 +452,7 @@ Err_:
         TxtMassage.Text = Massage
     End Sub
 
-    Private Sub TxtX_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TxtX_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TxtX.MouseMove
         MFlag = 2 : Call Go_Massage()
         TxtMassage.Text = Massage
     End Sub

@@ -57,6 +57,8 @@ Public Class ConeFormsTests
         Dim F As FEnen4 = Hiraku("FEnen4")
         F.TxtD1.Text = "200" : F.TxtD2.Text = "400" : F.TxtH.Text = "300" : F.TxtL.Text = "350" : F.TxtS.Text = "16" : F.TxtT.Text = "0"
         Keisan(F)
+        ' The ring opens 360 r2 / R2 degrees, R2 the slant from the apex, 600 above the base.
+        Assert.Equal(360 * 200 / Slant(600, 200), Suuchi("EC"), 1)
         ' The plane lies L - r2 = 150 from the axis: the flat face is a hyperbola that rises
         ' (r2 - 150) H / (r2 - r1) and is Sqrt(r2² - 150²) wide on each side at the base.
         Dim Plate() As Double = Gyou("破断面平板", 16)
@@ -179,17 +181,21 @@ Public Class ConeFormsTests
     <Fact>
     Public Sub FEnen11_CylinderThroughACone()
         Dim F As FEnen11 = Hiraku("FEnen11")
-        F.TxtD1.Text = "200" : F.TxtD2.Text = "400" : F.TxtH.Text = "300" : F.TxtX.Text = "0" : F.TxtY.Text = "0" : F.TxtS.Text = "16" : F.TxtT.Text = "0"
+        F.TxtD1.Text = "120" : F.TxtD2.Text = "440" : F.TxtH.Text = "220" : F.TxtX.Text = "40" : F.TxtY.Text = "30" : F.TxtS.Text = "16" : F.TxtT.Text = "2"
         Keisan(F)
-        ' A cone of radius 200 and height 300; the coaxial cylinder of radius 100 meets it at
-        ' half height and rises 150 to the apex.
-        Assert.Equal(Slant(200, 300), Suuchi("R"), 1)
-        Assert.Equal(360 * 200 / Slant(200, 300), Suuchi("EC"), 1)
-        Assert.Equal(Math.PI * 200 * 150 / 100, Suuchi("Area2"), 0)
+        ' Outer sizes less t: a cone of radius 219 and height 220.
+        Assert.Equal(Slant(219, 220), Suuchi("R"), 1)
+        Assert.Equal(360 * 219 / Slant(219, 220), Suuchi("EC"), 1)
+        ' The cylinder crosses the sector's seam: its hole ends on both edges, at 0° and at EC.
+        Dim Edge() As Double = Gyou("本体側展開図", 17), Seam() As Double = Gyou("本体側展開図", 18)
+        Assert.Equal(0, Seam(1), 1)
+        Assert.Equal(Seam(0), Slant(Edge(0), Edge(1)), 1)
+        Assert.Equal(Suuchi("EC"), 360 + Math.Atan2(Edge(1), Edge(0)) * 180 / Math.PI, 1)
         Dim Dxf As String = Shutsuryoku(F)
-        ' The sector's arc and two edges, the hole's S chords, the cylinder's S + 3 lines.
+        ' The sector's arc and two edges; the hole's and the cylinder's 20 steps less the two
+        ' that the doubled crossings leave empty or lead across the seam; the cylinder's frame.
         Assert.Equal(1, Kazu(Dxf, "ARC"))
-        Assert.Equal(2 + 16 + 19, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        Assert.Equal(2 + 18 + 18 + 3, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
     End Sub
 
@@ -202,6 +208,8 @@ Public Class ConeFormsTests
         Assert.Equal(50, Suuchi("L"), 1)
         Assert.Equal(Math.Sqrt(25 ^ 2 + 50 ^ 2 + 150 ^ 2), Gyou("コーナーＲ部データ", "0-0")(0), 1)
         Assert.Equal(Slant(125 - 50, 150), Gyou("コーナーＲ部データ", "0-8")(0), 1)
+        ' Two such corners and two flat triangles 50 wide, Slant(50, 150) high.
+        Assert.Equal((2 * HalfCone(100, 25, 50, 0, 150) + 50 * Slant(50, 150)) / 100, Suuchi("Area"), 4.0)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(44, Kazu(Dxf, "LINE", "CONTINUOUS"))
         Assert.Equal(36, Kazu(Dxf, "LINE", "DASHED"))
@@ -253,6 +261,9 @@ Public Class ConeFormsTests
         Assert.Equal(50, Suuchi("L1"), 1)
         Assert.Equal(50, Suuchi("L2"), 1)
         Assert.Equal(Slant(100 - 50, 150), Gyou("コーナーＲ部データ", "0-0")(0), 1)
+        ' Two half cones round one axis, radii 100 and 50, and two flat sides 50 wide at both
+        ' ends: all Slant(50, 150) along their sides.
+        Assert.Equal((Math.PI * 150 + 100) * Slant(50, 150) / 100, Suuchi("Area"), 4.0)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(49, Kazu(Dxf, "LINE", "CONTINUOUS"))
         Assert.Equal(36, Kazu(Dxf, "LINE", "DASHED"))
@@ -298,6 +309,12 @@ Public Class ConeFormsTests
         Assert.Equal(400, Suuchi("X"), 1)
         Assert.Equal(300, Suuchi("Y"), 1)
         Assert.Equal(Math.PI * 200, Gyou("円筒部データ", 16)(0), 1)
+        ' The cylinder's area is that of its pattern, the listed rim stations and heights.
+        Dim Rim As Double = 0
+        For I As Integer = 0 To 15
+            Rim += (Gyou("円筒部データ", I + 1)(0) - Gyou("円筒部データ", I)(0)) * (Gyou("円筒部データ", I)(1) + Gyou("円筒部データ", I + 1)(1)) / 2
+        Next
+        Assert.Equal(Rim / 100, Suuchi("Area1"), 1.0)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(44, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
@@ -364,5 +381,11 @@ Public Class ConeFormsTests
         Assert.Contains("計算エラー。正しいデータを入力して下さい。", Messages)
         Assert.False(IO.File.Exists(Pathf & "BANKIN.TMP"))
         F7.Close()
+        ' A formula typed into a box is worked out when the focus leaves it.
+        Dim F15 As FEnen15 = Hiraku("FEnen15"), FK As FKagami = Hiraku("FKagami")
+        F15.TxtB.Text = "600/2" : FK.TxtX.Text = "600/2"
+        Hanareru(F15.TxtB) : Hanareru(FK.TxtX)
+        Assert.Equal({"300", "300"}, {F15.TxtB.Text, FK.TxtX.Text})
+        F15.Close() : FK.Close()
     End Sub
 End Class

@@ -163,6 +163,23 @@ Friend Module Helper
         Return Math.Sqrt(Run ^ 2 + Rise ^ 2)
     End Function
 
+    ''' <summary>
+    ''' The surface that joins a half circle of radius R1 round (X1, 0) at height 0 to one of
+    ''' radius R2 round (X2, 0) at height H, point to point at equal angles: fine triangles.
+    ''' </summary>
+    Friend Function HalfCone(ByVal R1 As Double, ByVal X1 As Double, ByVal R2 As Double, ByVal X2 As Double, ByVal H As Double) As Double
+        Dim Point = Function(R As Double, X As Double, Z As Double, A As Double) New Double() {X + R * Math.Cos(A), R * Math.Sin(A), Z}
+        Dim Triangle = Function(P() As Double, Q() As Double, S() As Double)
+                           Dim U() As Double = {Q(0) - P(0), Q(1) - P(1), Q(2) - P(2)}, V() As Double = {S(0) - P(0), S(1) - P(1), S(2) - P(2)}
+                           Return Math.Sqrt((U(1) * V(2) - U(2) * V(1)) ^ 2 + (U(2) * V(0) - U(0) * V(2)) ^ 2 + (U(0) * V(1) - U(1) * V(0)) ^ 2) / 2
+                       End Function
+        HalfCone = 0
+        For I As Integer = 0 To 719
+            Dim A As Double = Math.PI * (I / 720 - 0.5), B As Double = A + Math.PI / 720
+            HalfCone += Triangle(Point(R1, X1, 0, A), Point(R2, X2, H, A), Point(R1, X1, 0, B)) + Triangle(Point(R2, X2, H, A), Point(R2, X2, H, B), Point(R1, X1, 0, B))
+        Next
+    End Function
+
     ' The number of entities of that kind in the DXF, of that line type where one is given.
     Friend Function Kazu(ByVal Dxf As String, ByVal Entity As String, Optional ByVal LineType As String = "") As Integer
         Dim Count As Integer = 0
