@@ -151,10 +151,10 @@ Public Class FFutama4
         For ChangeF1 = 0 To Module1.Sepa / 4
             ' ANGLES is set only for the first and last quarters. Between them it keeps 0, except
             ' at the shared points S/4 and 3S/4.
-            ANGLES(ChangeF1) = Module1.Hight / (Module1.Xza(1, ChangeF1) - Module1.Xza(0, ChangeF1)) * (Module1.Xza(1, ChangeF1) - Ck)
+            ANGLES(ChangeF1) = Module1.Zza(0, ChangeF1) / (Module1.Xza(1, ChangeF1) - Module1.Xza(0, ChangeF1)) * (Module1.Xza(1, ChangeF1) - Ck)
         Next
         For ChangeF1 = Module1.Sepa * 3 / 4 To Module1.Sepa
-            ANGLES(ChangeF1) = Module1.Hight / (Module1.Xza(1, ChangeF1) - Module1.Xza(0, ChangeF1)) * (Module1.Xza(1, ChangeF1) - Ck)
+            ANGLES(ChangeF1) = Module1.Zza(0, ChangeF1) / (Module1.Xza(1, ChangeF1) - Module1.Xza(0, ChangeF1)) * (Module1.Xza(1, ChangeF1) - Ck)
         Next
         For ChangeF1 = 0 To Module1.Sepa / 4
             Length3(ChangeF1) = Module1.Hight + Module1.A / 2 * (Ck / Sqrt(Module1.Hight ^ 2 + Ck ^ 2)) - ANGLES(ChangeF1)

@@ -76,7 +76,7 @@ Public Class FKakuensui
         ReDim X2(3, Sepa * 2 + 6)
         ReDim Y2(3, Sepa * 2 + 6)
 
-        Area = 0
+        Area = 0 : Area2 = 0
 
         Thick = Val(TxtT.Text)
         Hight = Val(TxtH.Text)
@@ -1137,10 +1137,10 @@ L0:
 		Call Go_Calc()
 		TxtS.Text = Atai
 		
-		' Scheck is read back after TxtS_Check. A non-empty box left with 0 is refilled from TxtSg
+		' Scheck is read back after TxtS_Check_Kaku. A non-empty box left with 0 is refilled from TxtSg
 		' and keeps focus.
 		Scheck = Val(TxtS.Text)
-		Call TxtS_Check()
+		Call TxtS_Check_Kaku()
 		
 		If TxtS.Text <> "" And Scheck = 0 Then
 			TxtS.Focus()

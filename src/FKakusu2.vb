@@ -950,8 +950,8 @@ ErrorHandler:
         End If
         ' Resizing here drops Button1's values. These arrays now hold each drawn line's slope (Ac)
         ' and intercept (Bc), and the H points.
-        ReDim Ac(4, Sepa + 2)
-        ReDim Bc(4, Sepa + 2)
+        ReDim Ac(4, Math.Max(15, Sepa + 2))
+        ReDim Bc(4, Math.Max(15, Sepa + 2))
         ReDim HXX(4, Sepa + 2)
         ReDim HYY(4, Sepa + 2)
 

@@ -35,6 +35,7 @@ Public Class FSukurr
         DI2 = Val(TxtDi2.Text)
         PP = Val(TxtP.Text)
         N = Val(TxtN.Text)
+        Thick = Val(TxtT.Text)
 
         ' Bunkatu is the total step count N·S; N = 2 and S = 12 give 24 steps, and C = 2π/12, 30°
         ' per step.
@@ -84,7 +85,7 @@ Public Class FSukurr
             Asc(J) = Bsc(J) + (DO1 - d1 * J - (DI1 - d2 * J))
         Next J
 
-        For J = 0 To Bunkatu
+        For J = 0 To Bunkatu - 1
             ' Each step adds the annulus π/4·(A² − B²) divided by S, one S-th of a full ring; the
             ' sum is in mm², and the report divides by 100 for cm².
             Area = Area + PI / 4 * (Asc(J) ^ 2 - Bsc(J) ^ 2) / PPPP
@@ -210,6 +211,7 @@ Err:
         Dim Hx1 As Byte
         Dim Hy1 As Double
         Dim I As Short
+        Dim PPPP As Short
 
         Call DOut_Check()
         If Flagp = 0 Then Exit Sub
@@ -219,10 +221,10 @@ Err:
 
         Call Start()
 
-        ' Each group exports 12 steps and reads Asc and Bsc up to index II*12 + 12. HXX and HYY
-        ' are used up to index 25, which fits only if Bunkatu + S + 1 ≥ 25; with S = 12 and N = 1
-        ' that is exactly 25.
-        For II = 0 To (Bunkatu / 12) - 1
+        ' Each group exports one turn of PPPP = S steps and reads Asc and Bsc up to index
+        ' II*S + S. HXX and HYY are used up to index 2S + 1, which fits as Bunkatu + S + 1 ≥ 2S + 1.
+        PPPP = Bunkatu / N
+        For II = 0 To N - 1
             ' With Outp = 0 every group is its own DXF section; otherwise one section is opened
             ' for the first group and closed once after the loop.
             If Outp = 0 Or (Outp <> 0 And II = 0) Then
@@ -237,30 +239,30 @@ Err:
 
             X = Asc(0) / 2 + 1
             Y = Asc(0) / 2 + 1
-            For I = 0 To 11
-                X1t = Asc(II * 12 + I) / 2 * Math.Cos(C * (II * 12 + I))
-                Y1t = Asc(II * 12 + I) / 2 * Math.Sin(C * (II * 12 + I))
-                X2t = Asc(II * 12 + I + 1) / 2 * Math.Cos(C * (II * 12 + I + 1))
-                Y2t = Asc(II * 12 + I + 1) / 2 * Math.Sin(C * (II * 12 + I + 1))
+            For I = 0 To PPPP - 1
+                X1t = Asc(II * PPPP + I) / 2 * Math.Cos(C * (II * PPPP + I))
+                Y1t = Asc(II * PPPP + I) / 2 * Math.Sin(C * (II * PPPP + I))
+                X2t = Asc(II * PPPP + I + 1) / 2 * Math.Cos(C * (II * PPPP + I + 1))
+                Y2t = Asc(II * PPPP + I + 1) / 2 * Math.Sin(C * (II * PPPP + I + 1))
                 Call DXF_Line(Layer, X1t + X, Y1t + Y, X2t + X, Y2t + Y)
                 Call DXF_Katamuki_2(X1t, Y1t, X2t, Y2t)
-                ' Slots 0 to 11 keep the line constants of the outer edge and 12 to 23 those of
-                ' the shaft edge; the intersection code below reads them in that layout.
+                ' Slots 0 to S - 1 keep the line constants of the outer edge and S to 2S - 1
+                ' those of the shaft edge; the intersection code below reads them in that layout.
                 Ac(0, I) = Aconst : Bc(0, I) = Bconst
             Next I
-            For I = 0 To 11
-                X1t = Bsc(II * 12 + I) / 2 * Math.Cos(C * (II * 12 + I))
-                Y1t = Bsc(II * 12 + I) / 2 * Math.Sin(C * (II * 12 + I))
-                X2t = Bsc(II * 12 + I + 1) / 2 * Math.Cos(C * (II * 12 + I + 1))
-                Y2t = Bsc(II * 12 + I + 1) / 2 * Math.Sin(C * (II * 12 + I + 1))
+            For I = 0 To PPPP - 1
+                X1t = Bsc(II * PPPP + I) / 2 * Math.Cos(C * (II * PPPP + I))
+                Y1t = Bsc(II * PPPP + I) / 2 * Math.Sin(C * (II * PPPP + I))
+                X2t = Bsc(II * PPPP + I + 1) / 2 * Math.Cos(C * (II * PPPP + I + 1))
+                Y2t = Bsc(II * PPPP + I + 1) / 2 * Math.Sin(C * (II * PPPP + I + 1))
                 Call DXF_Line(Layer, X1t + X, Y1t + Y, X2t + X, Y2t + Y)
                 Call DXF_Katamuki_1(X1t, Y1t, X2t, Y2t)
-                Ac(0, I + 12) = Aconst : Bc(0, I + 12) = Bconst
+                Ac(0, I + PPPP) = Aconst : Bc(0, I + PPPP) = Bconst
             Next I
 
-            X1t = X + Asc(II * 12) / 2
+            X1t = X + Asc(II * PPPP) / 2
             Y1t = Y
-            X2t = X + Bsc((II + 1) * 12 - 1) / 2
+            X2t = X + Bsc((II + 1) * PPPP - 1) / 2
             Y2t = Y
             Call DXF_Line(Layer, X1t, Y1t, X2t, Y2t)
             Call DXF_Line(Layer, X1t, Y1t, X2t, Y2t)
@@ -274,7 +276,7 @@ Err:
             ' line y = YY; XX = 0 is that line's slope.
             HXX(0, 0) = (Bc(0, 0) - YY) / (XX - Ac(0, 0))
             HYY(0, 0) = Ac(0, 0) * HXX(0, 0) + Bc(0, 0)
-            For I = 0 To 10
+            For I = 0 To PPPP - 2
                 ' When two neighbouring lines have the same slope, the comparison gives True,
                 ' which is -1 in arithmetic, so 1E-8 is added to the divisor and the division by
                 ' zero is avoided; otherwise the term is zero.
@@ -282,27 +284,27 @@ Err:
                 HYY(0, I + 1) = Ac(0, I + 1) * HXX(0, I + 1) + Bc(0, I + 1)
             Next I
 
-            HXX(0, 12) = (Bc(0, 11) - YY) / (XX - Ac(0, 11))
-            HYY(0, 12) = Ac(0, 11) * HXX(0, 12) + Bc(0, 11)
+            HXX(0, PPPP) = (Bc(0, PPPP - 1) - YY) / (XX - Ac(0, PPPP - 1))
+            HYY(0, PPPP) = Ac(0, PPPP - 1) * HXX(0, PPPP) + Bc(0, PPPP - 1)
             XX = 0 : YY = ToolPass
-            HXX(0, 13) = (Bc(0, 12) - YY) / (XX - Ac(0, 12))
-            HYY(0, 13) = Ac(0, 12) * HXX(0, 13) + Bc(0, 12)
+            HXX(0, PPPP + 1) = (Bc(0, PPPP) - YY) / (XX - Ac(0, PPPP))
+            HYY(0, PPPP + 1) = Ac(0, PPPP) * HXX(0, PPPP + 1) + Bc(0, PPPP)
 
-            For I = 12 To 22
+            For I = PPPP To 2 * PPPP - 2
                 HXX(0, I + 2) = (Bc(0, I + 1) - Bc(0, I)) / (Ac(0, I) - Ac(0, I + 1) - (Ac(0, I) - Ac(0, I + 1) = 0) * 0.00000001#)
                 HYY(0, I + 2) = Ac(0, I + 1) * HXX(0, I + 2) + Bc(0, I + 1)
             Next I
-            HXX(0, 25) = (Bc(0, 23) - YY) / (XX - Ac(0, 23))
-            HYY(0, 25) = Ac(0, 23) * HXX(0, 25) + Bc(0, 23)
+            HXX(0, 2 * PPPP + 1) = (Bc(0, 2 * PPPP - 1) - YY) / (XX - Ac(0, 2 * PPPP - 1))
+            HYY(0, 2 * PPPP + 1) = Ac(0, 2 * PPPP - 1) * HXX(0, 2 * PPPP + 1) + Bc(0, 2 * PPPP - 1)
 
-            For I = 0 To 11
+            For I = 0 To PPPP - 1
                 Call DXF_Line_p(Layer, HXX(0, I) + X, HYY(0, I) + Y, HXX(0, I + 1) + X, HYY(0, I + 1) + Y)
             Next I
-            Call DXF_Line_p(Layer, (HXX(0, 0) + X), (HYY(0, 0) + Y), (HXX(0, 12) + X), (HYY(0, 12) + Y))
-            For I = 13 To 24
+            Call DXF_Line_p(Layer, (HXX(0, 0) + X), (HYY(0, 0) + Y), (HXX(0, PPPP) + X), (HYY(0, PPPP) + Y))
+            For I = PPPP + 1 To 2 * PPPP
                 Call DXF_Line_p(Layer, HXX(0, I) + X, HYY(0, I) + Y, HXX(0, I + 1) + X, HYY(0, I + 1) + Y)
             Next I
-            Call DXF_Line_p(Layer, (HXX(0, 13) + X), (HYY(0, 13) + Y), (HXX(0, 25) + X), (HYY(0, 25) + Y))
+            Call DXF_Line_p(Layer, (HXX(0, PPPP + 1) + X), (HYY(0, PPPP + 1) + Y), (HXX(0, 2 * PPPP + 1) + X), (HYY(0, 2 * PPPP + 1) + Y))
 
             If Outp = 0 Then
                 Call DXF_End()

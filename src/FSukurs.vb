@@ -30,6 +30,7 @@ Public Class FSukurs
         DDi = Val(TxtDi.Text)
         DD = Val(TxtD.Text)
         PPi = Val(TxtP.Text)
+        Thick = Val(TxtT.Text)
         If RadioButton2.Checked = True Then
             ' P/D small: the whole turn becomes a closed ring whose inner circumference equals one
             ' helix turn at the shaft. C is 0, so no radial cut is drawn or exported.

@@ -224,7 +224,7 @@ Public Class FTokan2
         ' The first triangle is laid with its base on the x axis from (0, 0) to (G1(1), 0). Ans3
         ' from each Zahyou_Keisan call is fed back as GD0 for the next triangle, and Ans4 is that
         ' triangle's area.
-        XX(0, 0) = 0 : YY(0, 0) = 0 : XX(0, 1) = G1(1) : YY(0, 1) = 0 : GD0 = 0 : Zahyou_Keisan1H(G1(1), G1(2), P1(1), GD0, G1(1), 0) : GD0 = Ans3 : Area = Area + Ans4 : XX(0, 2) = Ans1 : YY(0, 2) = Ans2
+        XX(0, 0) = 0 : YY(0, 0) = 0 : XX(0, 1) = G1(1) : YY(0, 1) = 0 : GD0 = 0 : Zahyou_Keisan1H(G1(1), G1(2), P1(1), GD0, G1(1), 0) : GD0 = Ans3 : Area3 = Area3 + Ans4 : XX(0, 2) = Ans1 : YY(0, 2) = Ans2
 
         ' Each pass places points II + 2 and II + 3 from the two points before them. The chain
         ' must run in order, because every triangle depends on GD0 and the point coordinates left

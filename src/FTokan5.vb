@@ -85,11 +85,11 @@ Public Class FTokan5
             ' and Lengxm = 500 give 550 - 200 = 350 at Sn = 150, and 550 - 250 = 300 at Sn = 0.
             Ang = Leng1 - Math.Sqrt((Lengxm / 2) ^ 2 - Sn ^ 2)
             '========== Thick時に変更
-            TA1 = Ang / Math.Sin(CR) + Thick * 0.8 * Math.Tan(CR)
-            TA2 = Ang / Math.Sin(CR) - Thick * 0.2 * Math.Tan(CR)
+            TA1 = Ang / Math.Sin(CR) + Thick * 0.8 / Math.Tan(CR)
+            TA2 = Ang / Math.Sin(CR) - Thick * 0.2 / Math.Tan(CR)
             Ang = Ang - A1 * Math.Cos(CR)
-            TW1 = Ang / Math.Sin(CR) - Thick * 0.8 * Math.Tan(CR)
-            TW2 = Ang / Math.Sin(CR) + Thick * 0.2 * Math.Tan(CR)
+            TW1 = Ang / Math.Sin(CR) - Thick * 0.8 / Math.Tan(CR)
+            TW2 = Ang / Math.Sin(CR) + Thick * 0.2 / Math.Tan(CR)
             ' This keeps the smaller of the two lengths. For C below 90°, Tan(CR) is positive, so
             ' TA2 is taken here and TW1 below. For C above 90° the choice flips.
             If TA2 > TA1 Then

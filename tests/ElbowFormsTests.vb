@@ -125,11 +125,17 @@ Public Class ElbowFormsTests
     <Fact>
     Public Sub FFutama4_SquareToRoundBreeches2()
         Dim F As FFutama4 = Hiraku("FFutama4")
-        F.TxtA.Text = "400" : F.TxtB.Text = "300" : F.TxtD.Text = "150" : F.TxtH.Text = "400" : F.TxtX.Text = "200" : F.TxtS.Text = "16" : F.TxtT.Text = "0"
+        F.TxtA.Text = "260" : F.TxtB.Text = "180" : F.TxtD.Text = "380" : F.TxtH.Text = "420" : F.TxtX.Text = "560" : F.TxtS.Text = "24" : F.TxtT.Text = "0"
         Keisan(F)
-        Assert.Equal(Math.PI * 150 / 16, Gyou("分割円弧長さ", 1)(0), 1)
+        Assert.Equal(Math.PI * 380 / 24, Gyou("分割円弧長さ", 1)(0), 1)
+        ' The circle round A by B is square to the axis from (0, 0, H) to the branch's centre
+        ' (280, 0, 0). The cut-side ridge from the corner (130, 90) ends where the line from the
+        ' circle's point at 0° to the branch's meets the plane x = 280.
+        Dim N As Double = Slant(420, 280), R As Double = Slant(260, 180) / 2
+        Dim Z As Double = (420 + R * 280 / N) * 190 / (190 + 280 - R * 420 / N)
+        Assert.Equal(Math.Sqrt((280 - 130 * 420 / N) ^ 2 + 90 ^ 2 + (420 + 130 * 280 / N - Z) ^ 2), Gyou("稜線長さ", 13)(0), 1)
         Dim Dxf As String = Shutsuryoku(F)
-        Assert.Equal(32, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        Assert.Equal(40, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
     End Sub
 
@@ -203,6 +209,10 @@ Public Class ElbowFormsTests
             Girth += Ato("L2(" & I & ")")
         Next
         Assert.Equal(Math.PI * 200, Girth, 1.0)
+        ' The same sizes again give the same areas.
+        Dim Kakutou As Double = Ato("角筒部")
+        Keisan(F)
+        Assert.Equal(Kakutou, Ato("角筒部"))
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(57, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
@@ -252,12 +262,14 @@ Public Class ElbowFormsTests
     <Fact>
     Public Sub FSukurr_ReducingScrewFlight()
         Dim F As FSukurr = Hiraku("FSukurr")
-        F.TxtDo1.Text = "400" : F.TxtDo2.Text = "300" : F.TxtDi1.Text = "100" : F.TxtDi2.Text = "100" : F.TxtP.Text = "300" : F.TxtN.Text = "3" : F.TxtS.Text = "12" : F.TxtT.Text = "6"
+        F.TxtDo1.Text = "400" : F.TxtDo2.Text = "300" : F.TxtDi1.Text = "100" : F.TxtDi2.Text = "100" : F.TxtP.Text = "300" : F.TxtN.Text = "3" : F.TxtS.Text = "24" : F.TxtT.Text = "4.5"
         Keisan(F)
+        Assert.Equal(7.85 * Area * 4.5 / 1000, Weigth, 3)
         ' The flight leaves the shaft at the helix angle atan(P / pi d).
         Assert.Equal(Math.Round(Math.Atan(300 / (Math.PI * 100)) * 180 / Math.PI), Suuchi("CS"))
         Dim Dxf As String = Shutsuryoku(F)
-        Assert.Equal(78, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        ' A piece a turn: S outer and S shaft steps and its radial edge, written twice.
+        Assert.Equal(3 * (24 + 24 + 2), Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
     End Sub
 
@@ -298,5 +310,11 @@ Public Class ElbowFormsTests
         Assert.Contains("0°～90°の範囲で入力。！！！", Messages)
         Assert.Equal("0", F.TxtC.Text)
         F.Close()
+        ' Where the runs are split at S / 8, S must be a multiple of 8.
+        Dim E As FKakuensui = Hiraku("FKakuensui")
+        E.TxtS.Text = "12"
+        Hanareru(E.TxtS)
+        Assert.Contains("８の倍数ではありません。！！！　再入力して下さい。", Messages)
+        E.Close()
     End Sub
 End Class

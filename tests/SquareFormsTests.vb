@@ -107,15 +107,15 @@ Public Class SquareFormsTests
     <Fact>
     Public Sub FKakusu2_RoundedPyramidFrustum()
         Dim F As FKakusu2 = Hiraku("FKakusu2")
-        Kakumaru(F, "TxtR1=30;TxtR2=20;TxtA=200;TxtB=150;TxtS=16")
+        Kakumaru(F, "TxtR1=30;TxtR2=20;TxtA=200;TxtB=150;TxtS=12")
         Keisan(F)
         ' Corner radii R1 below and R2 above leave sides 400 - 60, 300 - 60, 200 - 40, 150 - 40,
         ' and the corners' quarter arcs are cut in S / 4.
         Assert.Equal({340, 240, 160, 110}, {Suuchi("X"), Suuchi("Y"), Suuchi("DA"), Suuchi("DB")})
-        Assert.Equal(20 * Math.PI / 2 / 4, Suuchi("L1"), 1)
-        Assert.Equal(30 * Math.PI / 2 / 4, Suuchi("L2"), 1)
+        Assert.Equal(20 * Math.PI / 2 / 3, Suuchi("L1"), 1)
+        Assert.Equal(30 * Math.PI / 2 / 3, Suuchi("L2"), 1)
         Dim Dxf As String = Shutsuryoku(F)
-        Assert.Equal(53, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        Assert.Equal(45, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
     End Sub
 
@@ -162,6 +162,16 @@ Public Class SquareFormsTests
         Keisan(F)
         Assert.Equal(150 * Math.Asin(100 / 150), Gyou("主管データ", 4)(0), 1)
         Assert.Equal(150 * Math.Asin(100 * Math.Sin(Math.PI / 4) / 150), Gyou("主管データ", 2)(0), 1)
+        ' The pad is the triangles between its ridges K and K + 1 and a contact line, with the
+        ' branch for K odd, with the main for K even.
+        Dim Pad As Double = 0
+        For K As Integer = 1 To 14
+            Dim A As Double = Gyou("補強板稜線長さ", K)(0), B As Double = Gyou("補強板稜線長さ", K + 1)(0)
+            Dim C As Double = If(K Mod 2 = 1, Gyou("補強板枝管接触線長さ", (K + 1) \ 2)(0), Gyou("補強板主管接触線長さ", K \ 2 + 1)(0))
+            Dim S As Double = (A + B + C) / 2
+            Pad += Math.Sqrt(S * (S - A) * (S - B) * (S - C))
+        Next
+        Assert.Equal(Pad / 100, Suuchi("Area3"), 1.0)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(55, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
@@ -196,9 +206,13 @@ Public Class SquareFormsTests
     <Fact>
     Public Sub FTokan5_SquareBranchTee()
         Dim F As FTokan5 = Hiraku("FTokan5")
-        F.TxtD.Text = "300" : F.TxtA.Text = "150" : F.TxtB.Text = "100" : F.TxtL.Text = "300" : F.TxtC.Text = "90" : F.TxtS.Text = "16" : F.TxtT.Text = "0"
+        F.TxtD.Text = "300" : F.TxtA.Text = "150" : F.TxtB.Text = "100" : F.TxtL.Text = "300" : F.TxtC.Text = "90" : F.TxtS.Text = "16" : F.TxtT.Text = "3.2"
         Keisan(F)
-        Assert.Equal(Math.PI * 300, Ato("円周長 (mm)"), 1)
+        Assert.Equal(Math.PI * (300 - 3.2), Ato("円周長 (mm)"), 1)
+        ' Square to the main, the branch is L long at its middle, and at its edges, 150 - 1.6 t
+        ' apart, longer by what the main falls away there.
+        Assert.Equal(300, Gyou("枝管データ(右側", 8)(1), 1)
+        Assert.Equal(300 + 150 - Math.Sqrt(150 ^ 2 - ((150 - 1.6 * 3.2) / 2) ^ 2), Gyou("枝管データ(右側", 0)(1), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(76, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
