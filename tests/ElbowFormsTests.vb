@@ -296,13 +296,16 @@ Public Class ElbowFormsTests
         Dim K As FKakuma1 = Hiraku("FKakuma1")
         K.TxtX1.Text = "260" : K.TxtX2.Text = "200" : K.TxtY1.Text = "180" : K.TxtY2.Text = "220" : K.TxtD.Text = "250" : K.TxtH.Text = "350" : K.TxtS.Text = "16" : K.TxtT.Text = "4"
         Keisan(K)
+        Dim Refused = Sub(G As Form)
+                          IO.File.Delete(Pathf & "BANKIN0.TMP")
+                          Assert.Throws(Of IO.FileNotFoundException)(Function() Shutsuryoku(G))
+                          Assert.Contains("計算されてないため出力しません。", Messages)
+                      End Sub
         Dim F As FErupai3 = Hiraku("FErupai3")
-        For Each G As Form In {F, K}
-            If G Is K Then Keisan(K) : Kotaenagara(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(K.PictureBox1, {EventArgs.Empty}))
-            IO.File.Delete(Pathf & "BANKIN0.TMP")
-            Assert.Throws(Of IO.FileNotFoundException)(Function() Shutsuryoku(G))
-            Assert.Contains("計算されてないため出力しません。", Messages)
-        Next
+        Refused(F)
+        Keisan(K)
+        Kotaenagara(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(K.PictureBox1, {EventArgs.Empty}))
+        Refused(K)
         K.Close()
         ' A tilt outside 0° to 90° is refused and set to 0.
         F.TxtC.Text = "120"
