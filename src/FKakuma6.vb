@@ -909,7 +909,7 @@ Err_Renamed:
         Fk.Hide() : Hight = Val(TxtH.Text)
         Dim Tyoku, Tyoku2, Y3, D2, DCD, DSD, DSK, DCK, X3, DD, K As Double
         Dim A As Double = Val(TxtX1.Text), B As Double = Val(TxtY1.Text), C As Double = Val(TxtX2.Text), D1 As Double = Val(TxtY2.Text)
-        D = Val(TxtD.Text) : DCD = CR * 180 / Math.PI : DCK = Kaku * 180 / Math.PI
+        D = Val(TxtD.Text) : DCD = CR : DCK = Kaku
         ReDim X1(0, 13), X2(0, 13), Y1(0, 13), Y2(0, 13), Xa(0), Ya(0), W(0), H(0), Startangle(0), Sweepangle(0)
         Red = 1
         D2 = A - D / 2 : DD = A + D / 2 : X3 = A + C

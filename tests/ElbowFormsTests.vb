@@ -293,8 +293,8 @@ Public Class ElbowFormsTests
     Public Sub InputChecksRefuseWrongAnglesAndOutputBeforeCalculation()
         ' Data output needs the form's own calculation: a form just opened from the menu has none,
         ' though another form was calculated, and the shape preview replaces the pattern.
-        Dim K As FKakuma1 = Hiraku("FKakuma1")
-        K.TxtX1.Text = "260" : K.TxtX2.Text = "200" : K.TxtY1.Text = "180" : K.TxtY2.Text = "220" : K.TxtD.Text = "250" : K.TxtH.Text = "350" : K.TxtS.Text = "16" : K.TxtT.Text = "4"
+        Dim K As FKakuma6 = Hiraku("FKakuma6")
+        K.TxtX1.Text = "260" : K.TxtX2.Text = "180" : K.TxtY1.Text = "150" : K.TxtY2.Text = "210" : K.TxtD.Text = "220" : K.TxtJ.Text = "320" : K.TxtS.Text = "24" : K.TxtT.Text = "2"
         Keisan(K)
         Dim Refused = Sub(G As Form)
                           IO.File.Delete(Pathf & "BANKIN0.TMP")
@@ -305,6 +305,8 @@ Public Class ElbowFormsTests
         Refused(F)
         Keisan(K)
         Kotaenagara(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(K.PictureBox1, {EventArgs.Empty}))
+        ' The preview draws the round tilted by the calculated angle, D cos CR high.
+        Assert.Equal(217.3, H(0), 1)
         Refused(K)
         K.Close()
         ' A tilt outside 0° to 90° is refused and set to 0.
