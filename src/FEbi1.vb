@@ -195,7 +195,7 @@ Public Class FEbi1
 
         ' A NaN area writes neither file, leaves CC and File_S untouched and is reported as error
         ' 6.
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             Err.Number = 6
             GoTo Label_Err
         Else
@@ -481,8 +481,12 @@ Label_Err:
                 For mcon = 0 To Sepa - 2
                     ' This is the corner where the lines of segments mcon and mcon + 1 meet, at x
                     ' = (B₂ − B₁)/(A₁ − A₂). Adjacent segments with equal slope have no such
-                    ' point, because the denominator is zero.
-                    HLENG(II, mcon + 1) = (Bc(II, mcon + 1) - Bc(II, mcon)) / (Ac(II, mcon) - Ac(II, mcon + 1))
+                    ' point, because the denominator is zero, so their shared end is used instead.
+                    If Ac(II, mcon) = Ac(II, mcon + 1) Then
+                        HLENG(II, mcon + 1) = LENG(0, mcon + 1)
+                    Else
+                        HLENG(II, mcon + 1) = (Bc(II, mcon + 1) - Bc(II, mcon)) / (Ac(II, mcon) - Ac(II, mcon + 1))
+                    End If
                     HWIDE(II, mcon + 1) = Ac(II, mcon) * HLENG(II, mcon + 1) + Bc(II, mcon)
                 Next mcon
 
