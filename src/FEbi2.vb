@@ -649,7 +649,7 @@ ERR_RTN:
         Dim D2 As Double = Val(TxtD2.Text)
         r = Val(TxtR.Text)
         C = Val(TxtC.Text) * Pi / 180
-        N = Val(TxtN.Text)
+        Dim N As Integer = Val(TxtN.Text)
 
         ReDim X1(0, N + 1)
         ReDim X2(0, N + 1)
