@@ -22,6 +22,7 @@ Public Class FEnen10
         On Error GoTo TENKAI_Error
 
         Flag = 0
+        CC = 0
 
         Area1 = 0#
         Area2 = 0#
@@ -370,6 +371,7 @@ Public Class FEnen10
                     ' restarts at 0 for each I, so an intersection 50 away takes 5000 passes.
                     Do
                         HT = HT + 0.01 * s
+                        If Not (((Zu_H + Zu_M * HT) / 2) ^ 2 >= A ^ 2) Then Err.Number = 6 : GoTo TENKAI_Error
                     Loop Until Zu_H / 2 - HT * Tan(Xg) - (Zu_N * HT + Sqrt(((Zu_H + Zu_M * HT) / 2) ^ 2 - A ^ 2)) < 0.01
                     W_c = HT / Cos(Xg)
                 Else
@@ -511,7 +513,7 @@ Public Class FEnen10
         ' Double arithmetic gives NaN instead of raising an error, for example from Sqrt of a
         ' negative number or an arcsine argument above 1, so On Error never sees it and NaN is
         ' caught here by its Str text. Falling past End If reaches TENKAI_Error with Err.Number 6,
-        ' so neither file is written and CC is left as it was.
+        ' so neither file is written and CC stays 0.
         If Str(Area1) = " NaN (非数値)" Then
             Err.Number = 6
         Else
@@ -1177,7 +1179,7 @@ err1:
         A = -Hight / ((RK1 - RL1) / 2 + R1)
         B = Hight - Rhn
         RA0 = RL1 / 2 - R1 + ((RK1 - RL1) / 2 + R1) / Hight * Rhn
-        Rx1 = RK1 / RL1 / Hight * Rhn * RL1 / 2 - Sqrt((RK1 / RL1 / Hight * Rhn * RL1 / 2) ^ 2 - Rx1 ^ 2)
+        Rx1 = (RL1 + (RK1 - RL1) / Hight * Rhn) / 2 - Sqrt(((RL1 + (RK1 - RL1) / Hight * Rhn) / 2) ^ 2 - Rx1 ^ 2)
 
         X1(0, 0) = RZk - RK1 / 2
         Y1(0, 0) = RZk * 2
