@@ -118,7 +118,7 @@ Public Class FEnen13
                     ' one point.
                     Do
                         T = T + 0.001 * K1
-                    Loop Until Hn / 2 - T * Math.Tan(CR) - Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2) < 0.01
+                    Loop While Hn / 2 - T * Math.Tan(CR) - Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2) >= 0.01
                     Yn2 = T / Math.Cos(CR)
                 Else
                     Err.Number = 6
@@ -165,7 +165,7 @@ Public Class FEnen13
                     End If
                     Do
                         T = T + 0.001 * K1
-                    Loop Until Hn / 2 - T * Math.Tan(CR) - Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2) < 0.01
+                    Loop While Hn / 2 - T * Math.Tan(CR) - Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2) >= 0.01
                     Yn2 = T / Math.Cos(CR)
                 Else
                     Err.Number = 6
@@ -205,7 +205,7 @@ Public Class FEnen13
                     End If
                     Do
                         T = T + 0.001 * K1
-                    Loop Until Hn / 2 - T * Math.Tan(CR) - Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2) < 0.01
+                    Loop While Hn / 2 - T * Math.Tan(CR) - Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2) >= 0.01
                     Yn2 = T / Math.Cos(CR)
                 Else
                     Err.Number = 6
@@ -770,12 +770,11 @@ Err_Part:
     End Sub
 
     ''' <summary>
-    ''' This serves TxtS, which TxtS_LostFocus also handles, so Go_Calc runs twice on one focus
-    ''' loss.
+    ''' This serves TxtL.
     ''' </summary>
-    Private Sub TxtT_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
-        Atai = TxtS.Text : Go_Calc()
-        TxtS.Text = Atai
+    Private Sub TxtT_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtL.LostFocus
+        Atai = TxtL.Text : Go_Calc()
+        TxtL.Text = Atai
     End Sub
 
     Private Sub TxtX_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtX.LostFocus
