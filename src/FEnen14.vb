@@ -180,8 +180,7 @@ Public Class FEnen14
                 n1 = aw / 2 + Rr * 2 * 3.14159265358979 / Sepa * i
                 A = aw / 2 + Rr * Math.Sin(6.28318530717958 / Sepa * i)
             Else
-                Rr = Rr + Thick / 2
-                n1 = (aw + 2 * Thick * 0.8) / 2 + aw / 2 + Rr * 2 * 3.14159265358979 / Sepa * i
+                n1 = (aw + 2 * Thick * 0.8) / 2 + Rr * 2 * 3.14159265358979 / Sepa * i
                 A = (aw + 2 * Thick * 0.8) / 2 + Rr * Math.Sin(6.28318530717958 / Sepa * i)
             End If
             c = 0
@@ -306,7 +305,7 @@ Public Class FEnen14
                 n1 = aw / 2 + nn + Rr * 3.14159265358979 + aw / Sq * (i - Sepa * 3 / 8)
                 A = aw / 2 - aw / Sq * (i - Sepa * 3 / 8)
             Else
-                n1 = (aw + 2 * Thick * 0.8) / 2 + (nn + 2 * Thick * 0.8) + Rr + (aw + 2 * Thick * 0.8) / Sq * (i - Sepa * 3 / 8)
+                n1 = (aw + 2 * Thick * 0.8) / 2 + (nn + 2 * Thick * 0.8) + Rr * 3.14159265358979 + (aw + 2 * Thick * 0.8) / Sq * (i - Sepa * 3 / 8)
                 A = (aw + 2 * Thick * 0.8) / 2 - (aw + 2 * Thick * 0.8) / Sq * (i - Sepa * 3 / 8)
             End If
             c = 0
