@@ -649,10 +649,10 @@ errd:
         If Xz = 0 Then
             Cn_X = MAX_L / 2
         Else
-            ' In arithmetic a True comparison counts as -1. A negative X therefore gives Cn_X =
-            ' L_D2, and a positive X gives MAX_L − L_D2. Example: D1 = 400, D2 = 200, X = 100
+            ' The D2 centre sits at the larger left reach of the two openings. Example: D1 = 400,
+            ' D2 = 200, X = 100
             ' gives MAX_L = 400 and Cn_X = 300, so both openings fit between 0 and 400.
-            Cn_X = MAX_L / 2 + ((Xz < 0) * (MAX_L / 2 - L_D2)) - ((Xz > 0) * (MAX_L / 2 - L_D2))
+            Cn_X = Math.Max(L_D1, L_D2)
         End If
 
         ' Segment 0 is the D2 opening and 1 is the D1 opening tilted by the angle. Segments 2 and
