@@ -28,12 +28,12 @@ Public Class FEnen5
     '********************************************************
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error GoTo ErrPROC
-        ' N is read even in R mode, where TxtS is hidden. N = 0 makes every kick * J NaN, the area
-        ' turns NaN and the run stops with error 6, so the hidden box must keep a nonzero value.
+        ' N is read even in R mode, where TxtS is hidden. N = 0 makes every kick * J NaN, so the
+        ' Xza and Yza coordinates turn NaN and the hidden box must keep a nonzero value.
         N = Val(TxtS.Text)                                  '分割数
         Dim Rxy(2, 2) As Double
-        ' The / operator gives a Double here. These bounds, the loop limits and the Yza(k, N / 2)
-        ' reads all round N / 2 the same way, so an odd N stays within the arrays. Example: N = 7
+        ' The / operator gives a Double here. These bounds and the loop limits
+        ' all round N / 2 the same way, so an odd N stays within the arrays. Example: N = 7
         ' gives 3.5, which becomes 4 everywhere.
         ReDim Xza(3, N / 2), Yza(3, N / 2), XX(0, 3), _
               YY(0, 3), Ac(0, 3), Bc(0, 3), HXX(0, 3), HYY(0, 3)
@@ -369,9 +369,8 @@ Public Class FEnen5
         X2(0, 7) = XX(0, 3) + CenterX : Y2(0, 7) = YY(0, 3) + CenterY
         '''' 展開面積
         S = (ZZ2 - ZZ1) / 2 + ZZ1                         '高さ
-        ' Distance between the inner and outer chord lines. Yza(k, N / 2) holds the full arc
-        ' height when N is even.
-        T = Ryousen12 - Yza(1, N / 2) - (Ryousen11 - Yza(0, N / 2)) '弦の距離
+        ' Distance between the inner and outer chord lines, each taken at its half chord.
+        T = Math.Sqrt(Ryousen12 ^ 2 - (ZZ2 / 2) ^ 2) - Math.Sqrt(Ryousen11 ^ 2 - (ZZ1 / 2) ^ 2) '弦の距離
         Area1 = S * T
         ' Circular segment between arc and chord: sector (θ / 2)·R² minus the triangle. Example: R
         ' = 100, θ = 1 rad gives 5000 - 4207 = 793.
@@ -385,7 +384,7 @@ Public Class FEnen5
         S = ZZ4                                             '高さ
         ' Pattern 2 ends in a point, so its area is a triangle from that point to the outer chord
         ' plus the outer segment.
-        T = Ryousen22 - Ryousen21 - Yza(3, N / 2)     '弦の距離
+        T = Math.Sqrt(Ryousen22 ^ 2 - (ZZ4 / 2) ^ 2) - Ryousen21     '弦の距離
         Area2 = S * T / 2
         Area3 = (Tenkaku22 / 2) * Ryousen22 ^ 2 - _
         Math.Sqrt(Ryousen22 ^ 2 - (ZZ4 / 2) ^ 2) * (ZZ4 / 2)
