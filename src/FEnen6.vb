@@ -113,7 +113,7 @@ Public Class FEnen6
 
             A = (Val(TxtD1.Text) + Thick * Cos(Tyoukaku) * 2) / 2 / Tan(Tyoukaku)
             Bh = Val(TxtH1.Text) - Thick * Sin(Tyoukaku) - Thick / Cos(Tyoukaku + ALPH) * Sin(ALPH)
-            C = Val(TxtH2.Text) + Thick / Cos(Tyoukaku + ALPH) * Sin(ALPH) + Thick / Cos(Tyoukaku - ALPH)
+            C = Val(TxtH2.Text) + Thick / Cos(Tyoukaku + ALPH) * Sin(ALPH) + Thick / Cos(Tyoukaku - ALPH) * Sin(ALPH)
             H3 = A - Bh - C
             Wd = Sqrt((Tan(Tyoukaku) * (C + H3 + H3)) ^ 2 + C ^ 2)
             L3 = C + H3
