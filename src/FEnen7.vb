@@ -170,8 +170,8 @@ Public Class FEnen7
             ' Unrolls the body side: the point's angle around the cone axis, as a fraction of a
             ' full turn, is scaled by Tenkaku. Example: a quarter turn with Tenkaku = 216° lands
             ' at 54° in the flat sector.
-            Y1v = Y1v * Math.Cos(Tenkaku * (Math.Atan(A / Math.Sqrt(((Xr + Y4 * CMas) / 2) ^ 2 - (A) ^ 2)) / (2 * Math.PI)))
             X2v = Y1v * Math.Sin(Tenkaku * (Math.Atan(A / Math.Sqrt(((Xr + Y4 * CMas) / 2) ^ 2 - (A) ^ 2)) / (2 * Math.PI)))
+            Y1v = Y1v * Math.Cos(Tenkaku * (Math.Atan(A / Math.Sqrt(((Xr + Y4 * CMas) / 2) ^ 2 - (A) ^ 2)) / (2 * Math.PI)))
             LENG(0, i) = Y1v
             WIDE(0, i) = X2v
         Next i
@@ -476,7 +476,7 @@ Err_Button1:
         Next i
 
         HLENG(0, Sepa / 2 + 2) = Math.Sqrt((Ryousen2 + ToolPass) ^ 2 - (ToolPass) ^ 2)
-        HWIDE(0, Sepa / 2 + 2) = Ac(0, Sepa / 2 + 1) * HLENG(0, Sepa / 2 + 1) + Bc(0, Sepa / 2 + 1)
+        HWIDE(0, Sepa / 2 + 2) = Ac(0, Sepa / 2 + 1) * HLENG(0, Sepa / 2 + 2) + Bc(0, Sepa / 2 + 1)
 
         '''''code　外側線'''''
         X1t = Ryousen1 * Math.Cos(Tenkaku)
