@@ -370,7 +370,7 @@ Public Class FEnen9
             End If
             PrintLine(1, TAB(20), "2.口径     mm              D2= " & TxtD2.Text)
             PrintLine(1, TAB(20), "3.高さ     mm               H= " & TxtH.Text)
-            PrintLine(1, TAB(20), "4.中心距離 mm               H= " & TxtX.Text)
+            PrintLine(1, TAB(20), "4.中心距離 mm               X= " & TxtX.Text)
             PrintLine(1, TAB(20), "5.ﾉｽﾞﾙ位置 mm               X= " & TxtHn.Text)
             PrintLine(1, TAB(20), "6.ﾉｽﾞﾙ角度 °               C= " & TxtC.Text)
             PrintLine(1, TAB(20), "7.ﾉｽﾞﾙ口径 mm               d= " & TxtD.Text)
