@@ -241,9 +241,9 @@ Public Class FEnhei2
         LineCount = Sepa + 3
 
         ' An angle of 0 gives CR = 0, an infinite A and WIDE(0, 0) = ∞ · 0, so Area1 is NaN. It is
-        ' matched by the text Str prints for it and sent to the handler as error 6 before any file
+        ' detected with Double.IsNaN and sent to the handler as error 6 before any file
         ' is written.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo ERR_Renamed
         End If
