@@ -129,7 +129,7 @@ Public Class FErupai
 
         ' The cut curve is symmetric about TN = π, so index k copies index Sepa − k; for example,
         ' Sepa/2 + 1 takes the value of Sepa/2 − 1.
-        For k = Sepa / 2 + 1 To Sepa
+        For k = Sepa \ 2 + 1 To Sepa
             LINE1(k) = LINE1(Sepa - k)
             LINE2(k) = LINE2(Sepa - k)
             LENG(0, k) = TV * k
