@@ -40,7 +40,7 @@ Public Class FErupai1
         ' mm.
         dTheta = cr3 * 2 * 3.14159265358979 / Sepa
         ista = (Sepa / 2)
-        For i = 0 To (Sepa / 2)
+        For i = 0 To Int(Sepa / 2)
             Ang = (3.14159265358979 * i) / ista
             d1 = cr9 * Math.Sin(Ang)
             d2 = cr2 * Math.Sin(Ang)
@@ -60,14 +60,14 @@ Public Class FErupai1
         ' and A(0) become 0.
         Hline = EE(0)
         Hhline = A(0)
-        For i = 0 To Sepa / 2
+        For i = 0 To Int(Sepa / 2)
             EE(i) = Hline - EE(i)
             A(i) = Hhline - A(i)
         Next i
 
         ' The pattern is symmetric about Ang = π, so the second half mirrors the first. With S =
         ' 12, EE(7) = EE(5).
-        For i = Sepa / 2 + 1 To Sepa
+        For i = Int(Sepa / 2) + 1 To Sepa
             EE(i) = EE((Sepa - i))
             A(i) = A((Sepa - i))
             LENG(0, i) = dTheta * i
