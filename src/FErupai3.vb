@@ -171,7 +171,7 @@ Public Class FErupai3
         End If
 
         ' The second half mirrors the first about index Sepa / 2.
-        For I = (Sepa / 2) + 1 To Sepa
+        For I = (Sepa \ 2) + 1 To Sepa
             L8(I) = L8((Sepa - I))
             L9(I) = L9((Sepa - I))
             LENG(0, I) = L0 * I
