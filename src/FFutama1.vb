@@ -10,6 +10,7 @@ Public Class FFutama1
 
         ' Area is summed below, so it must start at 0.
         Area = 0
+        CC = 0
         ' Val takes the leading number and gives 0 for blank or non-numeric text. Sepa, Thick and
         ' Hight are shared with the other routines.
         Sepa = Val(TxtS.Text)
@@ -206,6 +207,7 @@ Public Class FFutama1
             CC = CC + 1
 
         Next J
+        CC = 0
 
         '展開面積
 
@@ -363,7 +365,7 @@ Public Class FFutama1
         ''''ﾃﾞｰﾀの初期化終わり
 
         '計算結果のファイル書き込み 
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             ' A NaN area is turned into error 6 here, before either file is opened.
             Err.Number = 6
             GoTo Err
