@@ -139,6 +139,7 @@ Public Class FFutama2
             YY(0, Sepa * 2 + Sepa / 4 + 4 + CC) = YY(0, i * 2 + 2) + (YY(0, i * 2 + 1) - YY(0, i * 2 + 2)) / Aczz(i * 2) * Ziz(CC * 2)
             CC = CC + 1
         Next i
+        CC = 0
         For i = 2 To Sepa / 2 Step 2
             XzzzzA = XX(0, i + 1) - XX(0, i + 2)
             XzzzzB = YY(0, i + 1) - YY(0, i + 2)
@@ -237,9 +238,9 @@ Public Class FFutama2
         ArcCount = 0
         PicCount = 0
         LineCount = Sepa * 4 + Sepa / 2 + 8
-        ' Only an Area whose Str text is exactly this string counts as failed. It is reported as
+        ' An Area that is not a number counts as failed. It is reported as
         ' error 6 through the handler below, before any file is written.
-        If Str(Area) = " NaN (非数値)" Then Err.Number = 6 : GoTo L0
+        If Double.IsNaN(Area) Then Err.Number = 6 : GoTo L0
         FileOpen(1, Pathf & "BANKIN.TMP", OpenMode.Output)
         PrintLine(1, TAB(20), "＊＊＊　二又管_2 展開データ　＊＊＊")
         PrintLine(1)
