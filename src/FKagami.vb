@@ -104,6 +104,7 @@ Exit0:
             ' i is then added to the generator length, so the width is only as fine as 0.01.
             i = i + 0.01 * l0
             z0 = Math.Sqrt((a0 - i * Math.Cos(CR)) ^ 2 + (k / 2 * Math.Sin(n * R1)) ^ 2)
+            If Not (z0 <= r) Then GoTo Err_
 
             If y0 - Math.Sqrt(r ^ 2 - z0 ^ 2) - i * Math.Sin(CR) < 0.01 Then GoTo Exit1 Else GoTo Exit0
 Exit1:
