@@ -952,7 +952,7 @@ Public Class FKakuma2
         X1(0, 13) = Xad1
         Y1(0, 13) = 0
         X2(0, 13) = Xad1
-        If D / 2 > Yad2 Then Y2(0, 13) = Yad1 + D / 2 Else Y2(0, 13) = Yad1 + Yad2
+        If Dad / 2 > Yad2 Then Y2(0, 13) = Yad1 + Dad / 2 Else Y2(0, 13) = Yad1 + Yad2
 
         ' When the circle sticks out past the origin, everything is shifted. For example, X1 = 200
         ' with D = 500 gives X1max = -50, so all X values move by +50.
