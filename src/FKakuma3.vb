@@ -1324,8 +1324,8 @@ Err_Renamed:
         X2(0, 11) = Xj + D / 2 * Cos(Cb) : Y2(0, 11) = Yj - D / 2 * Sin(Cb)
 
         X1(0, 12) = 0 : Y1(0, 12) = Yj
-        If A / 2 > X2T Then
-            X2(0, 12) = Xj + A / 2
+        If D / 2 > X2T Then
+            X2(0, 12) = Xj + D / 2
         Else
             X2(0, 12) = Xj + X2T
         End If
