@@ -1023,7 +1023,7 @@ Err:    Call Err_Message(Err.Number)
 
         ' Moves the outline right so the mouth's left edge is not negative.
         If Lxtming < 0 Then
-            For I = 0 To 11
+            For I = 0 To 13
                 X1(0, I) = X1(0, I) - Lxtming
                 X2(0, I) = X2(0, I) - Lxtming
             Next
