@@ -779,11 +779,11 @@ Public Class FKakusu2
 
 
         ' XMIN and YMIN start at 2000 and 1000 and the maxima at 0, so each moves only beyond its
-        ' starting value. The scan covers indices 0 to Sepa + 2 of every row.
+        ' starting value. The scan covers indices 0 to Sepa + 5 of every row.
         XMAX = 0 : YMAX = 0 : XMIN = 2000 : YMIN = 1000      '----X,Y座標の最大最小用初期化----
 
         For J = 0 To 4
-            For I = 0 To Sepa + 2
+            For I = 0 To Sepa + 5
                 If X1(J, I) > XMAX Then XMAX = X1(J, I)
                 If Y1(J, I) > YMAX Then YMAX = Y1(J, I)
                 If X1(J, I) < XMIN Then XMIN = X1(J, I)
@@ -797,7 +797,7 @@ Public Class FKakusu2
         Next
 
         For J = 0 To 4
-            For I = 0 To Sepa + 2
+            For I = 0 To Sepa + 5
 
                 X1(J, I) = X1(J, I) - XMIN                                    '展開の左下を基軸(0,0)とする。
                 Y1(J, I) = Y1(J, I) - YMIN
@@ -1553,7 +1553,7 @@ ErrorHandler:
         End If
         Y2(0, 16) = Yd1
         X1(0, 17) = Xd1 : Y1(0, 17) = 0 : X2(0, 17) = Xd1
-        If A / 2 > Yd2 Then Y2(0, 17) = Yd1 + A / 2 Else Y2(0, 17) = Yd1 + Yd2
+        If B / 2 > Yd2 Then Y2(0, 17) = Yd1 + B / 2 Else Y2(0, 17) = Yd1 + Yd2
         ' An outlet reaching past the left or bottom edge makes L1 or L4 negative. Everything is
         ' shifted by that amount so all coordinates are zero or more.
         If L1 < 0 Then
