@@ -206,7 +206,7 @@ Public Class FKakusu4
             Next
         Next
         For i = 0 To 3
-            For J = 0 To 3
+            For J = 0 To 4
                 X1(i, J) = X1(i, J) - XMIN
                 Y1(i, J) = Y1(i, J) - YMIN
                 X2(i, J) = X2(i, J) - XMIN
@@ -785,7 +785,7 @@ Err_gaido2:
         r2 = Math.Atan(B / 2 / (A / 2))
         r6 = Wy1 - (r * Math.Sin(r2 + CRS))
         r2 = 3.14159265358979 + Math.Atan(B / 2 / (A / 2))
-        r7 = Wy1 + (r * Math.Sin(r2 + CRS))
+        r7 = Wy1 - (r * Math.Sin(r2 + CRS))
         r8 = Wy1 + Wy2
 
 
