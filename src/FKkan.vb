@@ -236,7 +236,7 @@ Public Class FKkan
         Print(1, TAB(20), "7.型紙用途                  ")
         If RadioButton3.Checked Then PrintLine(1, "[平板]") Else PrintLine(1, "[円筒]")
 
-        PrintLine(1, TAB(20), "・D1開口展開面積 cm2　  Area1= " & Format(Area1 / 100 * 2, "#######0"))
+        PrintLine(1, TAB(20), "・D1開口展開面積 cm2　  Area1= " & Format(Area1 / 100, "#######0"))
         PrintLine(1, TAB(20), "・部材質量 kg         Weigth1= " & Format(MWeigth / 1000, "####0.##") & "(" & MateN & ")")
 
         PrintLine(1, TAB(20), "・D2展開面積 cm2        Area2= " & Format(Area2 / 100, "#######0"))
