@@ -6,6 +6,7 @@ Public Class FSessen1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error GoTo ErrMsg
+        CC = 0
 
         ReDim LENGXmax(1)
         ReDim WIDEXmax(1)
@@ -293,9 +294,9 @@ Public Class FSessen1
         ArcCount = 0
         PicCount = 1
         LineCount = Sepa + 4
-        ' Sqrt and Atan return NaN instead of raising, so impossible dimensions are caught through
-        ' Area1's text. Setting Err.Number raises nothing; control falls through to ErrMsg.
-        If Str(Area1) = " NaN (非数値)" Then
+        ' Sqrt and Atan return NaN instead of raising, so impossible dimensions are caught by
+        ' testing Area1. Setting Err.Number raises nothing; control falls through to ErrMsg.
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
         Else
             FileOpen(1, PATHF & "BANKIN.TMP", OpenMode.Output)
