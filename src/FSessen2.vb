@@ -205,9 +205,9 @@ Public Class FSessen2
         PicCount = 3
         LineCount = Sepa + 3
 
-        ' A NaN opening area is detected by its string form and reported as error 6 before any
+        ' A NaN opening area is reported as error 6 before any
         ' file is opened.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo ErrHand
         End If
