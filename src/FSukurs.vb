@@ -128,6 +128,7 @@ Public Class FSukurs
         ' Double division raises no error, so degenerate input leaves Area as NaN. Its text form
         ' is tested here and sent to the handler as error 6 before any file is written.
         If Str(Area) = " NaN (非数値)" Then
+            CC = 0
             Err.Number = 6
             GoTo Button1_Click_Error
         End If
