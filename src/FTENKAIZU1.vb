@@ -38,6 +38,7 @@ Public Class FTenkaizu1
             Next J
         Next I
 
+        PenBlue.Dispose()
     End Sub
 
     Private Sub FTenkaizu1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
