@@ -42,6 +42,7 @@ Public Class FTenkaizu2
                 End If
             Next J
         Next I
+        PenBlue.Dispose()
 
 
     End Sub
