@@ -277,7 +277,7 @@ Public Class FTokan1
         LineCount = Sepa + 4
         ' Area1 comes out NaN when the arcsine ratio above passes 1. This check sends that case to
         ' HELP1 as error 6 before either file is opened.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo HELP1
         End If
