@@ -187,7 +187,7 @@ Public Class FTokan3
             If (WIDTH2(jj) < WIDEXmax(0)) Then
                 Area1 = Area1 + WIDTH1(jj + 1) * (WIDTH2(jj + 1) - WIDTH2(jj)) - (WIDTH1(jj + 1) - WIDTH1(jj)) * (WIDTH2(jj + 1) - WIDTH2(jj)) / 2
             Else
-                Area1 = Area1 - (WIDTH1(jj + 1) * (WIDTH2(jj) - WIDTH2(jj + 1)) - (WIDTH1(jj) - WIDTH1(jj + 1)) * (WIDTH2(jj) - WIDTH2(jj + 1)) / 2)
+                Area1 = Area1 - (WIDTH1(jj + 1) * (WIDTH2(jj) - WIDTH2(jj + 1)) + (WIDTH1(jj) - WIDTH1(jj + 1)) * (WIDTH2(jj) - WIDTH2(jj + 1)) / 2)
             End If
         Next
         ' WeigthCalc reads Area and leaves its result in Weigth. Area must therefore be set before
