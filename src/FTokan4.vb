@@ -309,8 +309,8 @@ Public Class FTokan4
 		PicCount = 1
 		LineCount = Sepa + 4
 
-		' NaN is detected by comparing Str's text, so only this exact rendering reaches error 6.
-		If Str(Area1) = " NaN (非数値)" Then
+		' A NaN Area1 is reported as error 6.
+		If Double.IsNaN(Area1) Then
 			Err.Number = 6
 			GoTo ErrE
 		Else
