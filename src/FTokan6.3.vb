@@ -33,6 +33,13 @@ Partial Public Class FTokan6
 
     End Sub
 
+    Private Sub FTokan6_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If PictureBox1.Image IsNot Nothing Then
+            PictureBox1.Image.Dispose()
+            PictureBox1.Image = Nothing
+        End If
+    End Sub
+
     Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Index = TxtD1.TabIndex
