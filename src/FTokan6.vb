@@ -1367,6 +1367,7 @@ Partial Public Class FTokan6
             ' LC(0, I) and LC(1, I) are 3D lengths, reused as the radii for the corner correction
             ' points of sides three/four and one/two.
             LC(0, I) = Math.Sqrt(Math.Pow((d / 2) - B22G, 2) + Math.Pow((B11X - CB), 2) + Math.Pow(B2XY, 2))
+            dCount4 = I
 
         Next I
 
@@ -1453,6 +1454,7 @@ Partial Public Class FTokan6
 
 
             LC(1, I) = Math.Sqrt(Math.Pow((d / 2) - B22G, 2) + Math.Pow((B11X), 2) + Math.Pow(B2XY, 2))
+            dCount5 = I
 
         Next I
 
@@ -2055,6 +2057,7 @@ Partial Public Class FTokan6
 ' and returns focus to the D1 box.
 Err_Renamed:
 
+        FileClose(1)
         Err_Message(Err.Number)
 
 

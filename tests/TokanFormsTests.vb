@@ -32,7 +32,7 @@ Public Class TokanFormsTests
         Assert.Equal(CB, Suuchi("Y"), 1)
         Assert.Equal(CB / 2 + 300 * Math.Cos(Math.PI / 3), Suuchi("Y1"), 1)
         Dim Dxf As String = Shutsuryoku(F)
-        Assert.Equal(150, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        Assert.Equal(166, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
     End Sub
 
