@@ -352,6 +352,7 @@ Public Class FYkan
         File_S = 1
         Exit Sub
 ErrorHandle:
+        CC = 0
         Err_Message(Err.Number)
         TxtD.Focus()
     End Sub
