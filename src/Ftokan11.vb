@@ -839,7 +839,7 @@ Err_Renamed:
         d1 = Val(Me.TxtD1.Text)
         d2 = Val(Me.TxtD2.Text)
 
-        Kakudo = 90
+        Kakudo = 3.14159265358979 / 2
         length = Val(Me.TxtL.Text)
         mincd = d1 * 3
         ReDim X1(0, 9)
