@@ -96,7 +96,7 @@ Public Class FEnen1
 
 
         'ファイルへの書き出し
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             ' A NaN area stops here, before BANKIN.TMP is opened, so the files from the last good
             ' run are left as they were.
             Err.Number = 6 : GoTo er1

@@ -512,9 +512,9 @@ Public Class FEnen10
 
         ' Double arithmetic gives NaN instead of raising an error, for example from Sqrt of a
         ' negative number or an arcsine argument above 1, so On Error never sees it and NaN is
-        ' caught here by its Str text. Falling past End If reaches TENKAI_Error with Err.Number 6,
+        ' caught here. Falling past End If reaches TENKAI_Error with Err.Number 6,
         ' so neither file is written and CC stays 0.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
         Else
             FileOpen(1, Pathf & "BANKIN.TMP", OpenMode.Output)

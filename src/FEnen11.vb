@@ -263,7 +263,7 @@ Public Class FEnen11
 
         '計算結果なし(オーバーフロー)
 
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo ErrorHandller
 

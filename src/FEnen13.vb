@@ -300,7 +300,7 @@ Public Class FEnen13
         ArcCount = 1 : PicCount = 1 : LineCount = Sepa + 4
         ' A negative square root anywhere above leaves Area1 as NaN. That case is caught here as
         ' error 6 before either file is written.
-        If Str(Area1) = " NaN (非数値)" Then Err.Number = 6 : GoTo Err_Part
+        If Double.IsNaN(Area1) Then Err.Number = 6 : GoTo Err_Part
         FileOpen(1, Pathf & "BANKIN.TMP", OpenMode.Output)
         PrintLine(1, TAB(20), "＊＊　ﾉｽﾞﾙ付円錐_5展開データ（同芯）　＊＊")
         PrintLine(1)

@@ -483,7 +483,7 @@ Public Class FEnen14
         End If
         ' A NaN area means the geometry failed. It goes to the error handler with code 6 before
         ' any file is opened.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo L1
         End If

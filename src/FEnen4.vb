@@ -265,7 +265,7 @@ Public Class FEnen4
         ArcCount = 1
         PicCount = 1
         LineCount = Sepa * 2
-        If Format(Area1) = " NaN (非数値)" Then Err.Number = 6
+        If Double.IsNaN(Area1) Then Err.Number = 6
 
         FileOpen(1, Pathf + "BANKIN.TMP", OpenMode.Output)
 

@@ -400,9 +400,9 @@ Public Class FEnen5
         ArcCount = 2 : PicCount = 0 : LineCount = 7
 
         ' Impossible sizes produce NaN through the square roots instead of an exception. NaN is
-        ' caught here by the text Str gives for it and routed to ErrPROC as error 6, the VB
+        ' caught here and routed to ErrPROC as error 6, the VB
         ' overflow number.
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             Err.Number = 6
             GoTo ErrPROC
         End If

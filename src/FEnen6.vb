@@ -232,9 +232,9 @@ Public Class FEnen6
         PicCount = 0
         LineCount = Sepa + 2
 
-        ' Compares Str of Area with the Japanese-locale NaN text. A match raises error 6 through
+        ' A NaN Area raises error 6 through
         ' the handler, so no files are written.
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             Err.Number = 6
             GoTo err
         End If

@@ -294,9 +294,9 @@ Public Class FEnen7
         PicCount = 1
         LineCount = Sepa + 4
 
-        ' An area that prints as the NaN text goes to the error handler before the report file is
+        ' A NaN area goes to the error handler before the report file is
         ' opened.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo Err_Button1
         End If

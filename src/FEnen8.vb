@@ -188,9 +188,9 @@ Public Class FEnen8
                 KI2 = Nod / 2 * (1 - Math.Cos(KI * K)) / Math.Tan(YAXX)
                 KI3 = Nod / 2 * (1 - Math.Cos(KI * K)) * Math.Cos(angle + PAI / 2 - YAXX) + KI2 * Math.Cos(CR)
                 KI4 = Lla + KI3 * Lha
-                ' NaN is detected by comparing Str's text with the string shown. A NaN Lha, from
+                ' A NaN Lha, from
                 ' zero diameter difference over zero height, goes to the handler as error 6.
-                If Str(Lha) <> " NaN (非数値)" Then
+                If Not Double.IsNaN(Lha) Then
                     If Val(NozKaku) < 90 Then
                         Wflag = 1.0#
                     Else
@@ -362,7 +362,7 @@ Public Class FEnen8
 
         ' This check runs before any file is opened, so a failed calculation leaves BANKIN.TMP and
         ' SAVE.TMP as they were.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo Err_Button1_Click
         End If

@@ -353,9 +353,9 @@ Public Class FEnen9
         ArcCount = 0
         PicCount = 2
         LineCount = Sepa * 4 + 3
-        ' A NaN from an out-of-range Sqrt or arcsine ends up in Area1. Str renders it as this
-        ' text, and the run goes to ERRTRAP as error 6 before any file is written.
-        If Str(Area1) = " NaN (非数値)" Then
+        ' A NaN from an out-of-range Sqrt or arcsine ends up in Area1. It is caught
+        ' here, and the run goes to ERRTRAP as error 6 before any file is written.
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo ERRTRAP
         Else

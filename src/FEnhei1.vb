@@ -198,9 +198,9 @@ Public Class FEnhei1
         PicCount = 1
         LineCount = Sepa + 3
 
-        ' A NaN area is caught by comparing against the exact text Str gives for NaN. It is raised
+        ' A NaN area is caught here. It is raised
         ' as error 6 (Overflow) through the common handler before any file is written.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo ErrorCatch
         End If

@@ -610,9 +610,8 @@ Err_Dxf:
         PicCount = 4
         LineCount = Sepa + 2
 
-        ' NaN is detected by the exact text Str returns for it. Any other text for NaN would pass
-        ' this check.
-        If Str(Area1) = " NaN (非数値)" Then
+        ' A NaN area is sent to the handler as error 6.
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo Err_Keijou
         End If

@@ -190,7 +190,7 @@ Public Class FEntoni1
         LineCount = Sepa + 3
 
         '-------  面積のエラー処理
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             Err.Number = 6
             GoTo Err_
         End If

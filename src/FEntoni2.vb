@@ -154,9 +154,9 @@ Public Class FEntoni2
         PicCount = 0
         LineCount = Sepa + 3
 
-        ' A NaN Area (see C above) is caught here by its text form and sent to the error path as
+        ' A NaN Area (see C above) is caught here and sent to the error path as
         ' error number 6, before any file is written.
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             Err.Number = 6
             GoTo Err_Button1_Click
         End If

@@ -405,10 +405,9 @@ Public Class FFutama3
         End If
         ArcCount = 0 : PicCount = 3 : LineCount = DC * 4 + 2
 
-        ' Double division by zero above yields Infinity or NaN instead of an error. This test
-        ' depends on Str giving exactly this text for NaN; when it matches, the code routes to the
-        ' handler with error 6.
-        If Str(Area) = " NaN (非数値)" Then Err.Number = 6 : GoTo BANKIERR
+        ' Double division by zero above yields Infinity or NaN instead of an error. A NaN area
+        ' routes to the handler with error 6.
+        If Double.IsNaN(Area) Then Err.Number = 6 : GoTo BANKIERR
         FileOpen(1, Pathf & "BANKIN.TMP", OpenMode.Output)
         PrintLine(1, TAB(20), "＊＊＊　二又角_1 展開データ　＊＊＊")
         PrintLine(1)

@@ -583,9 +583,9 @@ Public Class FFutama4
         ArcCount = 0        '円弧変数初期化
         PicCount = 3        'ピクチャカウント変数初期化
         LineCount = DC * 4 + 2        'ライン変数初期化
-        ' Str gives this text for NaN, which can come from a 0/0 in the divisions above. Error
+        ' NaN can come from a 0/0 in the divisions above. Error
         ' number 6 is the overflow error that Err_Message reports.
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             Err.Number = 6
             Module1.CC = 0
             GoTo display_error

@@ -156,7 +156,7 @@ Public Class FIento2
 
         ' A NaN area, such as from L1 = L2 = 0, goes to the error handler as error 6 before any
         ' file is written.
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             Err.Number = 6
             GoTo Err_Renamed
         End If

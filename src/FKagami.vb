@@ -166,9 +166,9 @@ Exit1:
         ArcCount = 0 : PicCount = 0
         LineCount = Sepa + 4
 
-        ' A Sqrt of a negative number leaves Area as NaN. This test compares against the text Str
-        ' produces for NaN.
-        If Str(Area) = " NaN (非数値)" Then GoTo Err_ 'Chechk
+        ' A Sqrt of a negative number leaves Area as NaN. This test sends it to
+        ' Err_.
+        If Double.IsNaN(Area) Then GoTo Err_ 'Chechk
 
         FileOpen(1, Pathf + "BANKIN.TMP", OpenMode.Output)
 

@@ -819,9 +819,8 @@ Public Class FKakusu2
         PicCount = 4
         LineCount = Sepa + 4
 
-        ' The test compares text, so it catches NaN only when Str returns exactly this string. It
-        ' then raises error 6 through ErrorHandler before BANKIN.TMP or SAVE.TMP is opened.
-        If Str(Area) = " NaN (非数値)" Then
+        ' A NaN area raises error 6 through ErrorHandler before BANKIN.TMP or SAVE.TMP is opened.
+        If Double.IsNaN(Area) Then
             Err.Number = 6
             GoTo ErrorHandler
         End If

@@ -224,7 +224,7 @@ Public Class FKakusu4
 
         ' A NaN area is sent as error 6 to the shared handler before either file is opened. So
         ' neither BANKIN.TMP nor SAVE.TMP is rewritten, and CC keeps its previous value.
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             Err.Number = 6
             GoTo Err_gaido2
         End If

@@ -217,7 +217,7 @@ Public Class FKkan
         ArcCount = 0 : PicCount = 1 : LineCount = Sepa + 5
         ' This NaN test runs before any file is opened, so a failed calculation leaves the
         ' previous BANKIN.TMP, SAVE.TMP and CC untouched.
-        If Str(Area1) = " NaN (非数値)" = True Then Err.Number = 6 : GoTo Err_Renamed
+        If Double.IsNaN(Area1) Then Err.Number = 6 : GoTo Err_Renamed
 
         FileOpen(1, Pathf & "BANKIN.TMP", OpenMode.Output)
         PrintLine(1, TAB(20), "＊＊＊　Ｋ管展開データ　＊＊＊")

@@ -136,8 +136,7 @@ Public Class FSukurr
         ' rule.
         LineCount = Bunkatu + 1
 
-        ' The check matches only where Str renders NaN with this exact Japanese text.
-        If Str(Area) = " NaN (非数値)" Then
+        If Double.IsNaN(Area) Then
             Err.Number = 6
             GoTo Err
         End If

@@ -125,9 +125,9 @@ Public Class FSukurs
             PicCount = 0
             LineCount = 1
         End If
-        ' Double division raises no error, so degenerate input leaves Area as NaN. Its text form
-        ' is tested here and sent to the handler as error 6 before any file is written.
-        If Str(Area) = " NaN (非数値)" Then
+        ' Double division raises no error, so degenerate input leaves Area as NaN. That is
+        ' caught here and sent to the handler as error 6 before any file is written.
+        If Double.IsNaN(Area) Then
             CC = 0
             Err.Number = 6
             GoTo Button1_Click_Error

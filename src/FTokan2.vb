@@ -322,9 +322,9 @@ Public Class FTokan2
         ' not drawn.
         ArcCount = 0 : PicCount = 2 : LineCount = Sepa * 2 + 4
 
-        ' Area1 becomes NaN when a square root or arcsine goes out of range. It is caught by its
-        ' text form and reported as error 6 before any file is written.
-        If Str(Area1) = " NaN (非数値)" Then Err.Number = 6 : GoTo F_err
+        ' Area1 becomes NaN when a square root or arcsine goes out of range. It is caught here
+        ' and reported as error 6 before any file is written.
+        If Double.IsNaN(Area1) Then Err.Number = 6 : GoTo F_err
         FileOpen(1, Pathf & "BANKIN.TMP", OpenMode.Output)
 
         PrintLine(1, TAB(20), "＊＊＊　ト管_1展開データ　＊＊＊")

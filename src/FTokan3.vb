@@ -285,9 +285,9 @@ Public Class FTokan3
         ArcCount = 0
         PicCount = 1
         LineCount = Sepa + 4
-        ' Area1 becomes NaN when a Sqrt in the loop got a negative argument. This text comparison
+        ' Area1 becomes NaN when a Sqrt in the loop got a negative argument. This check
         ' sends that case to the error trap as error 6 before any file is written.
-        If (Str(Area1)) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo error_trap
         End If

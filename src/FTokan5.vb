@@ -283,11 +283,11 @@ Public Class FTokan5
         ArcCount = 0
         PicCount = 3
         LineCount = Sepa * 2 + 6
-        ' Str turns NaN into exactly this text, so the test depends on that output. NaN comes, for
+        ' NaN comes, for
         ' example, from the square roots at 433 and 461 when Wydexm is larger than Lengxm. It is
         ' caught here, before BANKIN.TMP or SAVE.TMP is opened, so the previous report and save
         ' file are kept.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo Err_Renamed
         End If

@@ -1841,7 +1841,7 @@ Partial Public Class FTokan6
 
         ' A NaN area, such as one from the square root of a negative number, is sent to the
         ' handler as error 6 instead of being written to the report.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo Err_Renamed
         End If

@@ -273,7 +273,7 @@ Public Class FYkan
         LineCount = Sepa + 3
         ' This check runs before BANKIN.TMP is opened, so a NaN area goes to ErrorHandle as error
         ' 6 and neither the report nor the save file is written.
-        If Str(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo ErrorHandle
         End If

@@ -340,7 +340,7 @@ Public Class FTokan11
         LineCount = Sepa + 4
 
         ' A NaN area goes to the error handler as error 6, so neither file is written.
-        If Str$(Area1) = " NaN (非数値)" Then
+        If Double.IsNaN(Area1) Then
             Err.Number = 6
             GoTo Err_Renamed
         Else
