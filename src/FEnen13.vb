@@ -135,8 +135,8 @@ Public Class FEnen13
             ' The angle around the cone axis, atan(A/√(r² − A²)), is scaled by Tenkaku/(2π) to the
             ' developed angle. Row 0 therefore holds the hole outline in polar-to-Cartesian form
             ' with the apex at the origin.
-            Y = Y * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2)) / (2 * 3.14159265358979))
             Yn1 = Y * Math.Sin(Tenkaku * Math.Atan(A / Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2)) / (2 * 3.14159265358979))
+            Y = Y * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2)) / (2 * 3.14159265358979))
             LENG(0, i) = Y : WIDE(0, i) = Yn1
         Next i
         For i = Sepa / 8 + 1 To Sepa * 3 / 8
@@ -175,8 +175,8 @@ Public Class FEnen13
             Yn1 = Xn1 + Yn2
             LENG(1, i) = Y : WIDE(1, i) = Yn1
             Y = Cn + (X + T) / Math.Cos(Tenkaku2)
-            Y = Y * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2)) / (2 * 3.14159265358979))
             Yn1 = Y * Math.Sin(Tenkaku * Math.Atan(A / Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2)) / (2 * 3.14159265358979))
+            Y = Y * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2)) / (2 * 3.14159265358979))
             LENG(0, i) = Y : WIDE(0, i) = Yn1
         Next i
         For i = Sepa * 3 / 8 + 1 To Sepa / 2
@@ -215,8 +215,8 @@ Public Class FEnen13
             Yn1 = Xn1 + Yn2
             LENG(1, i) = Y : WIDE(1, i) = Yn1
             Y = Cn + (X + T) / Math.Cos(Tenkaku2)
-            Y = Y * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2)) / (2 * 3.14159265358979))
             Yn1 = Y * Math.Sin(Tenkaku * Math.Atan(A / Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2)) / (2 * 3.14159265358979))
+            Y = Y * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(((Hn + CY * T) / 2) ^ 2 - A ^ 2)) / (2 * 3.14159265358979))
             LENG(0, i) = Y : WIDE(0, i) = Yn1
         Next i
         ' The second half mirrors the first. For row 1, LENG keeps growing by the mirrored step

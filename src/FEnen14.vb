@@ -168,8 +168,8 @@ Public Class FEnen14
             ' radius r = (Dia + crz*c)/2, is scaled by Tenkaku / 2π. For example, 30 degrees
             ' around a cone with Tenkaku at 113.8 degrees lands at 9.5 degrees on the pattern.
             n1 = Cx + (D + c) / Math.Cos(G)
-            n1 = n1 * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
             L = n1 * Math.Sin(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
+            n1 = n1 * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
 
             LENG(0, i) = n1
             WIDE(0, i) = L
@@ -212,8 +212,8 @@ Public Class FEnen14
             LENG(1, i + Sepa / 8) = n1
             WIDE(1, i + Sepa / 8) = L
             n1 = Cx + (D + c) / Math.Cos(G)
-            n1 = n1 * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
             L = n1 * Math.Sin(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
+            n1 = n1 * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
 
             LENG(0, i + Sepa / 8) = n1
             WIDE(0, i + Sepa / 8) = L
@@ -253,8 +253,8 @@ Public Class FEnen14
             LENG(1, i + Sepa / 4) = n1
             WIDE(1, i + Sepa / 4) = L
             n1 = Cx + (D + c) / Math.Cos(G)
-            n1 = n1 * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
             L = n1 * Math.Sin(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
+            n1 = n1 * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
 
             LENG(0, i + Sepa / 4) = n1
             WIDE(0, i + Sepa / 4) = L
@@ -294,8 +294,8 @@ Public Class FEnen14
             LENG(1, i + Sepa * 5 / 8) = n1
             WIDE(1, i + Sepa * 5 / 8) = L
             n1 = Cx + (D + c) / Math.Cos(G)
-            n1 = n1 * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
             L = n1 * Math.Sin(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
+            n1 = n1 * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
 
             LENG(0, i + Sepa * 5 / 8) = n1
             WIDE(0, i + Sepa * 5 / 8) = L
@@ -335,8 +335,8 @@ Public Class FEnen14
             LENG(1, i + Sepa / 2) = n1
             WIDE(1, i + Sepa / 2) = L
             n1 = Cx + (D + c) / Math.Cos(G)
-            n1 = n1 * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
             L = n1 * Math.Sin(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
+            n1 = n1 * Math.Cos(Tenkaku * Math.Atan(A / Math.Sqrt(Math.Pow(((Dia + crz * c) / 2), 2) - Math.Pow(A, 2))) / 6.28318530717958)
 
             LENG(0, i + Sepa / 2) = n1
             WIDE(0, i + Sepa / 2) = L
