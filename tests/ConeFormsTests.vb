@@ -175,6 +175,10 @@ Public Class ConeFormsTests
         Assert.Equal(100 - 12.5, Gyou("ﾉｽﾞﾙ側展開データ", 8)(1), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(34 + 16 + 19, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        ' Set 140 aside at a tilt, the nozzle's side passes the wall: refused.
+        F.TxtX2.Text = "140" : F.TxtC.Text = "60"
+        Keisan(F)
+        Assert.Contains("計算エラー！　正しいデータを入力して下さい。", Messages)
         F.Close()
     End Sub
 
@@ -248,6 +252,11 @@ Public Class ConeFormsTests
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(2, Kazu(Dxf, "ARC"))
         Assert.Equal(71, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        ' At t 0 a cylinder template is the flat one.
+        Dim Flat = LENG.Clone()
+        F.RadioButton4.Checked = True
+        Keisan(F)
+        Assert.Equal(Flat, LENG)
         F.Close()
     End Sub
 
@@ -382,10 +391,10 @@ Public Class ConeFormsTests
         Assert.False(IO.File.Exists(Pathf & "BANKIN.TMP"))
         F7.Close()
         ' A formula typed into a box is worked out when the focus leaves it.
-        Dim F15 As FEnen15 = Hiraku("FEnen15"), FK As FKagami = Hiraku("FKagami")
-        F15.TxtB.Text = "600/2" : FK.TxtX.Text = "600/2"
-        Hanareru(F15.TxtB) : Hanareru(FK.TxtX)
-        Assert.Equal({"300", "300"}, {F15.TxtB.Text, FK.TxtX.Text})
-        F15.Close() : FK.Close()
+        Dim F15 As FEnen15 = Hiraku("FEnen15"), FK As FKagami = Hiraku("FKagami"), F13L As FEnen13 = Hiraku("FEnen13")
+        F15.TxtB.Text = "600/2" : FK.TxtX.Text = "600/2" : F13L.TxtL.Text = "600/2"
+        Hanareru(F15.TxtB) : Hanareru(FK.TxtX) : Hanareru(F13L.TxtL)
+        Assert.Equal({"300", "300", "300"}, {F15.TxtB.Text, FK.TxtX.Text, F13L.TxtL.Text})
+        F15.Close() : FK.Close() : F13L.Close()
     End Sub
 End Class

@@ -14,6 +14,15 @@ Public Class ElbowFormsTests
         Assert.Equal(500 * Half, Gyou("No.", 8)(1), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(4 * 17, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        ' One piece with a tool path: at the quarter points two segments run in line, and their
+        ' corner is their shared end.
+        F.RadioButton6.Checked = True : ToolPass = 5
+        Try
+            Keisan(F)
+            Assert.DoesNotContain("NaN", Shutsuryoku(F))
+        Finally
+            ToolPass = 0
+        End Try
         F.Close()
     End Sub
 
@@ -28,6 +37,10 @@ Public Class ElbowFormsTests
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(136, Kazu(Dxf, "LINE", "CONTINUOUS"))
         Assert.Equal(124, Kazu(Dxf, "LINE", "DASHED"))
+        ' The shape preview takes N from its box; the output keeps the calculated pieces.
+        F.TxtN.Text = "6"
+        Kotaenagara(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.PictureBox1, {EventArgs.Empty}))
+        Assert.Equal(136, Kazu(Shutsuryoku(F), "LINE", "CONTINUOUS"))
         F.Close()
     End Sub
 
@@ -179,6 +192,11 @@ Public Class ElbowFormsTests
         Assert.Equal(Top - Math.Sqrt(1000 ^ 2 - 150 ^ 2), Gyou("ﾉｽﾞﾙ側展開図", 8)(1), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(16 + 3, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        ' Tilted out past the rim, the nozzle's lines miss the head: no report.
+        IO.File.Delete(Pathf & "BANKIN.TMP")
+        F.TxtX.Text = "900" : F.TxtC.Text = "100"
+        Keisan(F)
+        Assert.False(IO.File.Exists(Pathf & "BANKIN.TMP"))
         F.Close()
     End Sub
 
@@ -243,6 +261,13 @@ Public Class ElbowFormsTests
         Assert.Equal(Math.PI * 600, Ato("円周長 (mm)"), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(39, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        ' A branch wider than the main meets no wall: refused, and the output waits for a
+        ' calculation.
+        F.TxtD2.Text = "700"
+        Keisan(F)
+        Assert.Contains("計算エラー！　正しいデータを入力して下さい。", Messages)
+        IO.File.Delete(Pathf & "BANKIN0.TMP")
+        Assert.Throws(Of IO.FileNotFoundException)(Function() Shutsuryoku(F))
         F.Close()
     End Sub
 

@@ -10,6 +10,15 @@ Public Class SquareFormsTests
         Next
     End Sub
 
+    ' The area in cm² inside the hole's outline, row 0 of LENG and WIDE.
+    Private Shared Function Menseki() As Double
+        Dim Sum As Double
+        For M = 0 To Sepa - 1
+            Sum += LENG(0, M) * WIDE(0, M + 1) - LENG(0, M + 1) * WIDE(0, M)
+        Next
+        Return Math.Round(Sum / 2 / 100)
+    End Function
+
     ' The ridge from a corner of the 400 by 300 base to a point of the round top (radius 100).
     Private Shared Function Ridge(ByVal Dx As Double, ByVal Dy As Double) As Double
         Return Math.Sqrt(Dx ^ 2 + Dy ^ 2 + 300 ^ 2)
@@ -140,6 +149,11 @@ Public Class SquareFormsTests
         Assert.Equal(200, Suuchi("DA"), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(13, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        ' An outlet wider than the base shifts the faces right; each face's fold still starts at
+        ' the end of its base.
+        F.TxtA.Text = "700"
+        Keisan(F)
+        Assert.Equal({X2(0, 0), Y2(0, 0)}, {X1(0, 4), Y1(0, 4)})
         F.Close()
     End Sub
 
@@ -150,6 +164,7 @@ Public Class SquareFormsTests
         Keisan(F)
         ' The hole in the main (radius 150) reaches 150 asin(100 / 150) round it either side.
         Assert.Equal(150 * Math.Asin(100 / 150), Gyou("主管データ", 4)(0), 1)
+        Assert.Equal(Menseki(), Ato("Area1"), 0)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(39, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
@@ -186,6 +201,7 @@ Public Class SquareFormsTests
         Assert.Equal(150 * Math.Asin(30 / 150), Gyou("主管データ", 0)(0), 1)
         Assert.Equal(150 * Math.Asin(130 / 150), Gyou("主管データ", 4)(0), 1)
         Assert.Equal(100, Gyou("主管データ", 4)(1), 1)
+        Assert.Equal(Menseki(), Ato("Area1"), 0)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(39, Kazu(Dxf, "LINE", "CONTINUOUS"))
         F.Close()
