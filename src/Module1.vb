@@ -767,7 +767,7 @@ Module Module1
     Public Sub Err_Message(ByVal ErrNo As Integer)
         Beep()
         ' Every listed code except 62 also runs Temp_Del, which hides the drawing forms, closes
-        ' all files and deletes the .TMP files; 62 keeps them. Unlisted codes only beep.
+        ' all files, deletes the .TMP files and clears CC; 62 keeps them. Unlisted codes only beep.
         Select Case ErrNo
             Case 5
                 MsgBox("エラー！　必要なアプリをセットしてください。", MsgBoxStyle.Exclamation)
@@ -886,6 +886,8 @@ Err_Del:
         ' is released before Kill.
         FileClose()
         Kill(Pathf + "*.TMP")
+        ' The calculation's files are gone, so ﾃﾞｰﾀ出力 waits for the next 計算.
+        CC = 0
 
         Exit Sub
 Err_Del:

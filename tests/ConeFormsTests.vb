@@ -385,10 +385,15 @@ Public Class ConeFormsTests
         Assert.Contains("幅Wは幅Bより大きくしてください。！！！　再入力して下さい。", Messages)
         F12.Close()
         Dim F7 As FEnen7 = Hiraku("FEnen7")
-        F7.TxtD1.Text = "100" : F7.TxtD2.Text = "200" : F7.TxtH.Text = "150" : F7.TxtX.Text = "145" : F7.TxtC.Text = "90" : F7.TxtD.Text = "30" : F7.TxtL.Text = "50"
+        F7.TxtD1.Text = "100" : F7.TxtD2.Text = "200" : F7.TxtH.Text = "150" : F7.TxtX.Text = "75" : F7.TxtC.Text = "90" : F7.TxtD.Text = "30" : F7.TxtL.Text = "50"
+        Keisan(F7)
+        F7.TxtX.Text = "145"
         Keisan(F7)
         Assert.Contains("計算エラー。正しいデータを入力して下さい。", Messages)
         Assert.False(IO.File.Exists(Pathf & "BANKIN.TMP"))
+        ' The refused calculation took the last one's arrays: no output until the next.
+        Assert.Throws(Of IO.FileNotFoundException)(Function() Shutsuryoku(F7))
+        Assert.Contains("計算されてないため出力しません。", Messages)
         F7.Close()
         ' A formula typed into a box is worked out when the focus leaves it.
         Dim F15 As FEnen15 = Hiraku("FEnen15"), FK As FKagami = Hiraku("FKagami"), F13L As FEnen13 = Hiraku("FEnen13")
