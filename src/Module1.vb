@@ -967,7 +967,7 @@ Err_Del:
             e.Graphics.DrawLine(p, X1f, Y1f, X2f, Y2f)
             i = i + 100
         Loop
-
+        p.Dispose()
     End Sub
 
     Public Sub WakuSakuzu_P(ByVal LENGXX As Double, ByVal WIDEXX As Double, ByVal RED As Double, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
