@@ -587,7 +587,6 @@ Public Class FFutama4
         ' number 6 is the overflow error that Err_Message reports.
         If Double.IsNaN(Area) Then
             Err.Number = 6
-            Module1.CC = 0
             GoTo display_error
         End If
         FileOpen(1, Pathf & "BANKIN.TMP", OpenMode.Output)

@@ -128,7 +128,6 @@ Public Class FSukurs
         ' Double division raises no error, so degenerate input leaves Area as NaN. That is
         ' caught here and sent to the handler as error 6 before any file is written.
         If Double.IsNaN(Area) Then
-            CC = 0
             Err.Number = 6
             GoTo Button1_Click_Error
         End If
