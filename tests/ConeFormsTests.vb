@@ -392,8 +392,7 @@ Public Class ConeFormsTests
         Assert.Contains("計算エラー。正しいデータを入力して下さい。", Messages)
         Assert.False(IO.File.Exists(Pathf & "BANKIN.TMP"))
         ' The refused calculation took the last one's arrays: no output until the next.
-        Assert.Throws(Of IO.FileNotFoundException)(Function() Shutsuryoku(F7))
-        Assert.Contains("計算されてないため出力しません。", Messages)
+        Kotowarareru(F7)
         F7.Close()
         ' A formula typed into a box is worked out when the focus leaves it.
         Dim F15 As FEnen15 = Hiraku("FEnen15"), FK As FKagami = Hiraku("FKagami"), F13L As FEnen13 = Hiraku("FEnen13")

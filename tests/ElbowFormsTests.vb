@@ -39,7 +39,7 @@ Public Class ElbowFormsTests
         Assert.Equal(124, Kazu(Dxf, "LINE", "DASHED"))
         ' The shape preview takes N from its box; the output keeps the calculated pieces.
         F.TxtN.Text = "6"
-        Kotaenagara(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.PictureBox1, {EventArgs.Empty}))
+        Mieru(F.PictureBox1)
         Assert.Equal(136, Kazu(Shutsuryoku(F), "LINE", "CONTINUOUS"))
         F.Close()
     End Sub
@@ -266,8 +266,7 @@ Public Class ElbowFormsTests
         F.TxtD2.Text = "700"
         Keisan(F)
         Assert.Contains("計算エラー！　正しいデータを入力して下さい。", Messages)
-        IO.File.Delete(Pathf & "BANKIN0.TMP")
-        Assert.Throws(Of IO.FileNotFoundException)(Function() Shutsuryoku(F))
+        Kotowarareru(F)
         F.Close()
     End Sub
 
@@ -321,18 +320,13 @@ Public Class ElbowFormsTests
         Dim K As FKakuma6 = Hiraku("FKakuma6")
         K.TxtX1.Text = "260" : K.TxtX2.Text = "180" : K.TxtY1.Text = "150" : K.TxtY2.Text = "210" : K.TxtD.Text = "220" : K.TxtJ.Text = "320" : K.TxtS.Text = "24" : K.TxtT.Text = "2"
         Keisan(K)
-        Dim Refused = Sub(G As Form)
-                          IO.File.Delete(Pathf & "BANKIN0.TMP")
-                          Assert.Throws(Of IO.FileNotFoundException)(Function() Shutsuryoku(G))
-                          Assert.Contains("計算されてないため出力しません。", Messages)
-                      End Sub
         Dim F As FErupai3 = Hiraku("FErupai3")
-        Refused(F)
+        Kotowarareru(F)
         Keisan(K)
-        Kotaenagara(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(K.PictureBox1, {EventArgs.Empty}))
+        Mieru(K.PictureBox1)
         ' The preview draws the round tilted by the calculated angle, D cos CR high.
         Assert.Equal(217.3, H(0), 1)
-        Refused(K)
+        Kotowarareru(K)
         K.Close()
         ' A tilt outside 0° to 90° is refused and set to 0.
         F.TxtC.Text = "120"

@@ -83,6 +83,18 @@ Friend Module Helper
         Kotaenagara(Sub() GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, {EventArgs.Empty}))
     End Sub
 
+    ' Clicks the form's picture, which shows the shape preview.
+    Friend Sub Mieru(ByVal Picture As Control)
+        Kotaenagara(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Picture, {EventArgs.Empty}))
+    End Sub
+
+    ' Presses ﾃﾞｰﾀ出力 on a form with no calculation to put out: no DXF, CalCheck's message.
+    Friend Sub Kotowarareru(ByVal F As Form)
+        IO.File.Delete(Pathf & "BANKIN0.TMP")
+        Assert.Throws(Of IO.FileNotFoundException)(Function() Shutsuryoku(F))
+        Assert.Contains("計算されてないため出力しません。", Messages)
+    End Sub
+
     Private Sub Kotaeru(ByVal sender As Object, ByVal e As EventArgs)
         For Each F As Form In Application.OpenForms
             If F.GetType().Name.Contains("MessageBox") Then
