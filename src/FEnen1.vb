@@ -292,13 +292,13 @@ er1:
     End Sub
 
     ''' <summary>
-    ''' If Scheck is 0 after TxtS_Check, a nonempty entry is replaced by the default TxtSg.
+    ''' If Scheck is 0 after TxtS_Check, an entry, empty or not, is replaced by the default TxtSg.
     ''' </summary>
     Private Sub TxtS_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
         Atai = TxtS.Text : Go_Calc() : TxtS.Text = Atai
 
         Scheck = Val(TxtS.Text) : TxtS_Check()
-        If TxtS.Text <> "" And Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg
+        If Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg
 
     End Sub
     ''' <summary>

@@ -937,9 +937,9 @@ err1:
         Atai = TxtS.Text : Call Go_Calc() : TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' Scheck is read after TxtS_Check; a nonblank entry that leaves it at 0 is replaced by
+        ' Scheck is read after TxtS_Check; an entry, blank or not, that leaves it at 0 is replaced by
         ' TxtSg, and focus stays on TxtS.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

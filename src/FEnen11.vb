@@ -722,7 +722,7 @@ ErrorHandller:
         Call TxtS_Check()
 
         ' Text that reads as 0 is refused: focus returns and the default TxtSg is restored.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus() : TxtS.Text = TxtSg
         End If
     End Sub

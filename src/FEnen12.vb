@@ -938,7 +938,7 @@ Err_Sub__Handles:
 
 
     ''' <summary>
-    ''' If TxtS_Check leaves Scheck at 0 for non-empty text, focus returns here and TxtSg is
+    ''' If TxtS_Check leaves Scheck at 0 for any text, empty too, focus returns here and TxtSg is
     ''' restored.
     ''' </summary>
     Private Sub TxtS_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
@@ -947,7 +947,7 @@ Err_Sub__Handles:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -957,12 +957,12 @@ Err_Part:
     End Sub
 
     ''' <summary>
-    ''' A Scheck of 0 after TxtS_Check_Kaku restores TxtSg unless the box is empty.
+    ''' A Scheck of 0 after TxtS_Check_Kaku restores TxtSg, for an empty box too.
     ''' </summary>
     Private Sub TxtS_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
         Atai = TxtS.Text : Go_Calc() : TxtS.Text = Atai
         Scheck = Val(TxtS.Text) : TxtS_Check_Kaku()
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus() : TxtS.Text = TxtSg
         End If
     End Sub

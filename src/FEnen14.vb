@@ -1412,9 +1412,9 @@ L0:     Beep()
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check_Kaku()
-        ' Scheck is read after TxtS_Check_Kaku, and a zero with non-empty text restores the
+        ' Scheck is read after TxtS_Check_Kaku, and a zero, an empty box too, restores the
         ' default TxtSg.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -964,9 +964,9 @@ ErrorTrap:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty S that leaves Scheck at 0 after TxtS_Check is replaced with the default
+        ' An S, empty or not, that leaves Scheck at 0 after TxtS_Check is replaced with the default
         ' TxtSg, and focus stays in the box.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -575,9 +575,9 @@ ErrorTxt:
 
         TxtS_Check()
 
-        ' An empty box is left as it is. Any other text that Val reads as 0, such as "0" or "abc",
+        ' Any text that Val reads as 0, an empty box too, such as "0" or "abc",
         ' is replaced with TxtSg and focus is kept.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -455,9 +455,9 @@ errd:
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
 
-        ' A non-empty entry that leaves Scheck at 0 puts focus back on the box and restores the
+        ' An entry, empty or not, that leaves Scheck at 0 puts focus back on the box and restores the
         ' default TxtSg.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -828,9 +828,9 @@ Timerr:
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
 
-        ' An empty entry or a nonzero Scheck after TxtS_Check is kept. Otherwise focus returns and
+        ' A nonzero Scheck after TxtS_Check is kept. Otherwise focus returns and
         ' the default TxtSg is put back.
-        If TxtS.Text = "" Or Scheck <> 0 Then Exit Sub
+        If Scheck <> 0 Then Exit Sub
         TxtS.Focus()
         TxtS.Text = TxtSg
     End Sub

@@ -826,7 +826,7 @@ Err_PRO:
         Call TxtS_Check()
         ' Val gives 0 for text that is not a number, so both a zero and an unreadable S refocus
         ' the box and restore TxtSg.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -537,9 +537,9 @@ err:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty entry whose value is zero is replaced by the default TxtSg and focus is
+        ' An entry whose value is zero, an empty one too, is replaced by the default TxtSg and focus is
         ' kept.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

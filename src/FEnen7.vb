@@ -840,9 +840,9 @@ Ch_Error:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' If TxtS_Check leaves Scheck at 0 while the field is not empty, focus returns and the
+        ' If TxtS_Check leaves Scheck at 0, an empty field too, focus returns and the
         ' default TxtSg is restored.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

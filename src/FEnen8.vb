@@ -188,9 +188,8 @@ Public Class FEnen8
                 KI2 = Nod / 2 * (1 - Math.Cos(KI * K)) / Math.Tan(YAXX)
                 KI3 = Nod / 2 * (1 - Math.Cos(KI * K)) * Math.Cos(angle + PAI / 2 - YAXX) + KI2 * Math.Cos(CR)
                 KI4 = Lla + KI3 * Lha
-                ' A NaN Lha, from
-                ' zero diameter difference over zero height, goes to the handler as error 6.
-                If Not Double.IsNaN(Lha) Then
+                ' A NaN KI4, from equal diameters or zero height, goes to the handler as error 6.
+                If Not Double.IsNaN(KI4) Then
                     If Val(NozKaku) < 90 Then
                         Wflag = 1.0#
                     Else
@@ -202,7 +201,8 @@ Public Class FEnen8
                     Loop Until KI4 / 2 - YYY * Math.Tan(CR) - Math.Sqrt(((KI4 + Lha * YYY) / 2) ^ 2 - A ^ 2) < 0.01#
                     YAxt = YYY / Math.Cos(CR)
                 Else
-                    Err.Number = 6
+                    ' The arrays are reset already, so the drawing windows are hidden before the message.
+                    Temp_Del() : Err.Number = 6
                     GoTo Err_Button1_Click
                 End If
             End If
@@ -892,9 +892,9 @@ Err_Button3_Click:
 
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty count that reads as zero is refused and the default restored. Zero would
-        ' make K = 2π/SEPA divide by zero.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        ' A count that reads as zero, an empty box too, is refused and the default restored. Zero
+        ' would make K = 2π/SEPA divide by zero.
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -757,9 +757,9 @@ ERRTRAP:
         TxtS.Text = Atai         '--データの移動
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()           '----初期値変換
-        ' TxtS_Check may replace Scheck. A non-empty entry still giving 0 is refused: focus
+        ' TxtS_Check may replace Scheck. An entry still giving 0, an empty one too, is refused: focus
         ' returns and TxtSg is restored.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -529,12 +529,12 @@ ErrorCatch:
         Call Go_Calc()
         TxtS.Text = Atai
 
-        ' Scheck is the value TxtS_Check tests. A non-blank box whose Scheck ends at 0 gets the
+        ' Scheck is the value TxtS_Check tests. A box whose Scheck ends at 0, a blank one too, gets the
         ' default TxtSg back and keeps focus.
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
 
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -619,7 +619,7 @@ ERR_Renamed:
         Scheck = Val(TxtS.Text)
 
         Call TxtS_Check()  '空白チェック
-        If Not TxtS.Text = "" And Scheck = False Then
+        If Scheck = False Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

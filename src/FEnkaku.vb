@@ -96,7 +96,7 @@ Public Class FEnkaku
         HXX(0, S) = (JHY(0) - JHY(S)) / (JHX(S) - JHX(0) - (JHX(S) - JHX(0) = 0) * 10 ^ -8)
         HYY(0, S) = JHX(0) * HXX(0, S) + JHY(0)
 
-        For S = 0 To Sepa + 5
+        For S = 0 To Sepa + 4
             Call DXF_Line_p(Layer, HXX(0, S), HYY(0, S), HXX(0, S + 1), HYY(0, S + 1))
         Next S
         Call DXF_Line_p(Layer, HXX(0, S), HYY(0, S), HXX(0, 0), HYY(0, 0))
@@ -807,9 +807,9 @@ Err_Keijou:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty entry that leaves Scheck at 0 is refused: focus returns to TxtS and the
+        ' An entry, empty or not, that leaves Scheck at 0 is refused: focus returns to TxtS and the
         ' TxtSg default is put back.
-        If TxtS.Text <> "" And Scheck = 0 Then          'S
+        If Scheck = 0 Then          'S
             Me.TxtS.Focus()
             TxtS.Text = TxtSg
             Exit Sub

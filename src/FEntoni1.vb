@@ -469,8 +469,8 @@ Err_:   Call Err_Message(Err.Number)
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-blank entry that Val reads as 0 keeps the focus here and puts TxtSg back.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        ' An entry that Val reads as 0, a blank one too, keeps the focus here and puts TxtSg back.
+        If Scheck = 0 Then
             TxtS.Focus() '再フォーカスセット
             TxtS.Text = TxtSg
         End If

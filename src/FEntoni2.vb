@@ -360,8 +360,8 @@ Err_Button3_Click:      ' エラー処理
     Private Sub TxtS_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
         Atai = TxtS.Text : Call Go_Calc() : TxtS.Text = Atai
         Scheck = Val(TxtS.Text) : Call TxtS_Check()
-        ' A zero from TxtS_Check on non-empty text puts the focus back and restores TxtSg.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        ' A zero from TxtS_Check, on empty text too, puts the focus back and restores TxtSg.
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -533,9 +533,9 @@ err:
         '-------3 to 15
         Scheck = Val(TxtS.Text)
         TxtS_Check()
-        ' A non-empty entry that leaves Scheck at 0 after TxtS_Check is replaced by TxtSg, and
+        ' An entry, empty or not, that leaves Scheck at 0 after TxtS_Check is replaced by TxtSg, and
         ' focus stays in the box.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
             Exit Sub

@@ -369,9 +369,9 @@ Err_Renamed:
         Atai = TxtS.Text : Call Go_Calc() : TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty entry that evaluates to zero is replaced by the default TxtSg, and focus
+        ' An entry that evaluates to zero, an empty one too, is replaced by the default TxtSg, and focus
         ' returns to the box.
-        If TxtS.Text <> "" And Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg : Exit Sub
+        If Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg : Exit Sub
     End Sub
 
     Private Sub TxtD1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtD1.LostFocus

@@ -369,7 +369,7 @@ Err_Btn3_Click:
     End Sub
 
     ''' <summary>
-    ''' A non-empty entry that is still 0 after TxtS_Check is replaced by TxtSg, since Sepa divides
+    ''' An entry, empty or not, that is still 0 after TxtS_Check is replaced by TxtSg, since Sepa divides
     ''' angles and lengths in Button1.
     ''' </summary>
     Private Sub TxtS_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
@@ -378,7 +378,7 @@ Err_Btn3_Click:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         TxtS_Check()
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

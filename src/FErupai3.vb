@@ -496,9 +496,9 @@ Err1:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty entry leaving Scheck at 0 is reset to TxtSg, since Sepa divides L0 and sizes
+        ' An entry, empty or not, leaving Scheck at 0 is reset to TxtSg, since Sepa divides L0 and sizes
         ' every array.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -756,11 +756,11 @@ Err:
         Call Go_Calc()
         Me.TxtS.Text = Atai
 
-        ' A non-empty entry whose Scheck ends as 0, after Val or TxtS_Check, is replaced by the
+        ' An entry, empty or not, whose Scheck ends as 0, after Val or TxtS_Check, is replaced by the
         ' default TxtSg and focus returns to the box.
         Scheck = Val(Me.TxtS.Text)
         Call TxtS_Check()
-        If Me.TxtS.Text <> "" And Scheck = 0 Then Me.TxtS.Focus() : Me.TxtS.Text = TxtSg
+        If Scheck = 0 Then Me.TxtS.Focus() : Me.TxtS.Text = TxtSg
     End Sub
 
     Private Sub TxtD1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtD1.LostFocus

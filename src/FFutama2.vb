@@ -497,9 +497,9 @@ L0:     Call Err_Message(Err.Number)
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty text that still reads as 0 after TxtS_Check is replaced by the default
+        ' A text that still reads as 0, an empty one too, after TxtS_Check is replaced by the default
         ' TxtSg.
-        If TxtS.Text <> "" And Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg
+        If Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg
     End Sub
 
     Private Sub TxtD1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtD1.LostFocus

@@ -665,9 +665,9 @@ BANKIERR:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A nonempty entry that leaves Scheck at 0 after TxtS_Check is replaced by TxtSg, and
+        ' An entry, empty or not, that leaves Scheck at 0 after TxtS_Check is replaced by TxtSg, and
         ' focus returns to the box.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

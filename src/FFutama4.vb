@@ -871,9 +871,9 @@ display_error:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' Scheck is read after TxtS_Check; a non-empty box with Scheck 0 is refocused and reset to
+        ' Scheck is read after TxtS_Check; a box with Scheck 0, empty or not, is refocused and reset to
         ' TxtSg.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -383,9 +383,9 @@ Err_Cmd3:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         TxtS_Check()        '分割数の条件チェック
-        ' The test reads Scheck after TxtS_Check has run; a rejected non-empty entry gets focus
-        ' back and falls back to TxtSg, while a blank box is left blank.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        ' The test reads Scheck after TxtS_Check has run; a rejected entry, blank or not, gets focus
+        ' back and falls back to TxtSg.
+        If Scheck = 0 Then
             TxtS.Focus()        '口径分割数アクティブ表示
             TxtS.Text = TxtSg
         End If

@@ -380,8 +380,8 @@ EndP:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty entry that comes out as zero is replaced with the default TxtSg.
-        If TxtS.Text <> "" And Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg
+        ' An entry that comes out as zero, an empty one too, is replaced with the default TxtSg.
+        If Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg
     End Sub
 
     Private Sub TxtD1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtD1.LostFocus

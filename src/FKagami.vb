@@ -405,9 +405,9 @@ Err_:
     Private Sub TxtS_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
         Atai = TxtS.Text : Call Go_Calc() : TxtS.Text = Atai
         Scheck = Val(TxtS.Text) : Call TxtS_Check()
-        ' A non-empty entry that leaves Scheck at 0 after TxtS_Check is replaced by TxtSg. This
+        ' An entry, empty or not, that leaves Scheck at 0 after TxtS_Check is replaced by TxtSg. This
         ' includes text that Val reads as 0.
-        If TxtS.Text <> "" And Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg
+        If Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg
     End Sub
 
     Private Sub TxtD_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtD.LostFocus

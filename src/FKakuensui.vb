@@ -1137,12 +1137,12 @@ L0:
 		Call Go_Calc()
 		TxtS.Text = Atai
 		
-		' Scheck is read back after TxtS_Check_Kaku. A non-empty box left with 0 is refilled from TxtSg
+		' Scheck is read back after TxtS_Check_Kaku. A box left with 0, empty or not, is refilled from TxtSg
 		' and keeps focus.
 		Scheck = Val(TxtS.Text)
 		Call TxtS_Check_Kaku()
 		
-		If TxtS.Text <> "" And Scheck = 0 Then
+		If Scheck = 0 Then
 			TxtS.Focus()
 			TxtS.Text = TxtSg
 		End If

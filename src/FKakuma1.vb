@@ -845,9 +845,9 @@ Err_Rtn:    'エラー時の処理
 
         Call TxtS_Check()
 
-        ' A nonblank entry that evaluates to 0 is refused. Focus returns to TxtS and the box is
+        ' An entry that evaluates to 0, a blank one too, is refused. Focus returns to TxtS and the box is
         ' reset to TxtSg.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg          ' 口径表示
         End If

@@ -714,9 +714,9 @@ Public Class FKakuma2
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()  '開発中
-        ' If the text is non-empty but Scheck ends up 0, focus stays here and the default TxtSg is
+        ' If Scheck ends up 0, for an empty text too, focus stays here and the default TxtSg is
         ' restored.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

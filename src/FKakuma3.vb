@@ -1033,7 +1033,7 @@ Err_Renamed:
     End Sub
 
     ''' <summary>
-    ''' A non-empty entry whose Scheck is 0 after TxtS_Check is rejected. Focus stays in the box and
+    ''' An entry, empty or not, whose Scheck is 0 after TxtS_Check is rejected. Focus stays in the box and
     ''' the default TxtSg is restored.
     ''' </summary>
     Private Sub TxtS_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TxtS.LostFocus
@@ -1042,7 +1042,7 @@ Err_Renamed:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         TxtS_Check()
-        If Not TxtS.Text = "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -847,8 +847,8 @@ Err:    Call Err_Message(Err.Number)
         If Atai < 20 Then
             Beep() : MsgBox("２０以上の４の倍数で指定してください。！！！　再入力して下さい。") : TxtS.Focus() : TxtS.Text = TxtSg : Exit Sub
         End If
-        ' When TxtS_Check leaves Scheck at 0 for a non-empty box, the text is reset to TxtSg.
-        Scheck = Val(TxtS.Text) : Call TxtS_Check() : If TxtS.Text <> "" And Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg
+        ' When TxtS_Check leaves Scheck at 0 for a box, empty or not, the text is reset to TxtSg.
+        Scheck = Val(TxtS.Text) : Call TxtS_Check() : If Scheck = 0 Then TxtS.Focus() : TxtS.Text = TxtSg
     End Sub
     Private Sub TxtD_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtD.LostFocus
         Atai = TxtD.Text : Call Go_Calc() : TxtD.Text = Atai

@@ -857,9 +857,9 @@ Err1:
         Scheck = Val(TxtS.Text)
 
         Call TxtS_Check()
-        ' A non-blank S that TxtS_Check leaves at zero is reset to the default TxtSg, and focus is
+        ' An S, blank or not, that TxtS_Check leaves at zero is reset to the default TxtSg, and focus is
         ' kept on the box.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -442,7 +442,7 @@ Public Class FKakuma6
 
         If Kaishi_1 > Owari_1 Then
             For I1 = 2 To (Owari_1 + Sepa - Kaishi_1 + 1) * 2 + 2 Step 2
-                Y1(0, I1 + 1) = YY(0, I1)
+                X1(0, I1 + 1) = XX(0, I1) : Y1(0, I1 + 1) = YY(0, I1)
                 X2(0, I1 + 1) = XX(0, I1 + 1) : Y2(0, I1 + 1) = YY(0, I1 + 1)
                 X1(0, I1 + 2) = XX(0, I1 + 1) : Y1(0, I1 + 2) = YY(0, I1 + 1)
                 X2(0, I1 + 2) = XX(0, I1 - 1) : Y2(0, I1 + 2) = YY(0, I1 - 1)
@@ -770,12 +770,12 @@ Err_Renamed:
     End Sub
 
     ''' <summary>
-    ''' Go_Calc works on Atai and the result goes back into the box. Non-empty text that evaluates
+    ''' Go_Calc works on Atai and the result goes back into the box. Text that evaluates
     ''' to 0 is replaced with TxtSg and focus returns.
     ''' </summary>
     Private Sub TxtS_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
         Atai = TxtS.Text : Go_Calc() : TxtS.Text = Atai : Scheck = Val(TxtS.Text) : TxtS_Check()
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus() : TxtS.Text = TxtSg
         End If
     End Sub

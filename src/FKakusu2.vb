@@ -1256,9 +1256,9 @@ ErrorHandler:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' If Scheck is 0 after TxtS_Check while the box is not empty, the box is reset to TxtSg
+        ' If Scheck is 0 after TxtS_Check, for an empty box too, the box is reset to TxtSg
         ' and keeps focus. Val gives 0 for text it cannot read.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

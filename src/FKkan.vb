@@ -434,9 +434,9 @@ Err_Renamed:
 
     Private Sub TxtS_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
         Atai = Me.TxtS.Text : Call Go_Calc() : Me.TxtS.Text = Atai
-        ' A zero S in a non-empty box is replaced by the default TxtSg and focus is returned to
-        ' it; an empty box is left empty.
-        Scheck = Val(Me.TxtS.Text) : Call TxtS_Check() : If Me.TxtS.Text <> "" And Scheck = 0.0# Then Me.TxtS.Focus() : Me.TxtS.Text = TxtSg
+        ' A zero S, an empty box too, is replaced by the default TxtSg and focus is returned to
+        ' it.
+        Scheck = Val(Me.TxtS.Text) : Call TxtS_Check() : If Scheck = 0.0# Then Me.TxtS.Focus() : Me.TxtS.Text = TxtSg
     End Sub
     Private Sub TxtC_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtC.LostFocus
         Atai = Me.TxtC.Text : Call Go_Calc() : Me.TxtC.Text = Atai

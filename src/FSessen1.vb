@@ -605,7 +605,7 @@ ErrMsg:
         Call TxtS_Check()
         ' Val gives 0 for text that is not a number, so such entries are refused and reset to
         ' TxtSg.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

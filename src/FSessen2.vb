@@ -611,11 +611,11 @@ ErrHand:
         Call Go_Calc()
         TxtS.Text = Atai
 
-        ' Scheck is tested after TxtS_Check. A zero with non-empty text refocuses the box and
+        ' Scheck is tested after TxtS_Check. A zero, an empty box too, refocuses the box and
         ' restores TxtSg.
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

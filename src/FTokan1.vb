@@ -683,9 +683,9 @@ ERR1:   Err_Message(Err.Number)
 
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' If TxtS_Check sets Scheck to 0 for a non-empty entry, the box is reset to the default
+        ' If TxtS_Check sets Scheck to 0 for an entry, empty or not, the box is reset to the default
         ' TxtSg.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

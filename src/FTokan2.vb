@@ -609,12 +609,12 @@ F_err:
     End Sub
 
     ''' <summary>
-    ''' Go_Calc works on Atai, and the result replaces the text. A non-empty entry whose checked
+    ''' Go_Calc works on Atai, and the result replaces the text. An entry, empty or not, whose checked
     ''' value is zero is reset to TxtSg and keeps focus.
     ''' </summary>
     Private Sub TxtS_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
         Atai = TxtS.Text : Go_Calc() : TxtS.Text = Atai : Scheck = Val(TxtS.Text) : TxtS_Check()
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus() : TxtS.Text = TxtSg
         End If
     End Sub

@@ -666,9 +666,9 @@ error_trap:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty entry that leaves Scheck at 0 after TxtS_Check is replaced by the default
+        ' An entry, empty or not, that leaves Scheck at 0 after TxtS_Check is replaced by the default
         ' TxtSg, and focus stays in the box.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -802,8 +802,8 @@ ErrE:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty S of zero would divide by zero in Theta1, so the default TxtSg is restored.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        ' An S of zero, an empty one too, would divide by zero in Theta1, so the default TxtSg is restored.
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

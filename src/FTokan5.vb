@@ -748,9 +748,9 @@ Err_Renamed:
         TxtS.Text = Atai
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        ' TxtS_Check may change Scheck. A zero with non-empty text restores the default TxtSg and
+        ' TxtS_Check may change Scheck. A zero, an empty box too, restores the default TxtSg and
         ' keeps focus on the box.
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

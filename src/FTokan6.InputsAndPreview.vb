@@ -144,7 +144,7 @@ Partial Public Class FTokan6
         Scheck = Val(TxtS.Text)
         TxtS_Check()
 
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If
@@ -228,12 +228,12 @@ Partial Public Class FTokan6
         Go_Calc()
         TxtS.Text = Atai
 
-        ' Scheck is read again after TxtS_Check. A non-empty S that ends at 0 keeps the focus and
+        ' Scheck is read again after TxtS_Check. An S that ends at 0, an empty one too, keeps the focus and
         ' falls back to TxtSg.
         Scheck = Val(TxtS.Text)
         TxtS_Check()
 
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

@@ -600,8 +600,8 @@ ErrorHandle:
     End Sub
 
     ''' <summary>
-    ''' After Go_Calc, a non-empty entry that TxtS_Check leaves with Scheck = 0 is replaced by TxtSg
-    ''' and focus returns to TxtS. An empty box is left as is.
+    ''' After Go_Calc, an entry, empty or not, that TxtS_Check leaves with Scheck = 0 is replaced by TxtSg
+    ''' and focus returns to TxtS.
     ''' </summary>
     Private Sub TxtS_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtS.LostFocus
         Atai = TxtS.Text
@@ -610,7 +610,7 @@ ErrorHandle:
         'SUUTI────────
         Scheck = Val(TxtS.Text)
         Call TxtS_Check()
-        If TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
         End If

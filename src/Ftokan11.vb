@@ -724,9 +724,9 @@ Err_Renamed:
         Me.TxtS.Text = Atai     'データターミナル
         Scheck = Val(Me.TxtS.Text)
         Call TxtS_Check()
-        ' A non-empty entry that leaves Scheck at 0 is replaced with TxtSg, because RS divides by
+        ' An entry, empty or not, that leaves Scheck at 0 is replaced with TxtSg, because RS divides by
         ' Sepa. Val gives 0 for "0" or "abc".
-        If Me.TxtS.Text <> "" And Scheck = 0 Then
+        If Scheck = 0 Then
             TxtS.Focus()
             TxtS.Text = TxtSg
             Exit Sub

@@ -143,6 +143,14 @@ Public Class ConeFormsTests
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(2, Kazu(Dxf, "ARC"))
         Assert.Equal(4 + 16 + 19, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        ' Equal diameters make no cone to search the nozzle's edge on: refused, not searched for
+        ' ever. An emptied count is a zero one and comes back as the default.
+        F.TxtD2.Text = "100"
+        Keisan(F)
+        Assert.Contains("計算エラー！　正しいデータを入力して下さい。", Messages)
+        F.TxtS.Text = ""
+        Hanareru(F.TxtS)
+        Assert.Equal(TxtSg, F.TxtS.Text)
         F.Close()
     End Sub
 
@@ -326,6 +334,15 @@ Public Class ConeFormsTests
         Assert.Equal(Rim / 100, Suuchi("Area1"), 1.0)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(44, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        ' With a tool path, the pyramid's closes in one line a corner (4 + 1 + 16 + 1), the
+        ' cylinder's in 16 + 3.
+        ToolPass = 5
+        Try
+            Keisan(F)
+            Assert.Equal(22 + 19, Kazu(Shutsuryoku(F), "LINE", "PHANTOM"))
+        Finally
+            ToolPass = 0
+        End Try
         F.Close()
     End Sub
 

@@ -98,6 +98,13 @@ Public Class SquareFormsTests
         Assert.Equal(Ridge(100, 150), Gyou("稜線長さ", 0)(0), 1)
         Dim Dxf As String = Shutsuryoku(F)
         Assert.Equal(32, Kazu(Dxf, "LINE", "CONTINUOUS"))
+        ' Off centre the first fan runs past point 0, and the second fan still begins on the
+        ' circle point where the first ends.
+        F.TxtX1.Text = "260" : F.TxtX2.Text = "180" : F.TxtY1.Text = "150" : F.TxtY2.Text = "210" : F.TxtD.Text = "220" : F.TxtH.Text = "" : F.TxtJ.Text = "320" : F.TxtS.Text = "24" : F.TxtT.Text = "2"
+        Keisan(F)
+        Assert.True(Kaishi_1 > Owari_1)
+        Assert.Equal(X2(1, 3), X1(1, 4), 1)
+        Assert.Equal(Y2(1, 3), Y1(1, 4), 1)
         F.Close()
     End Sub
 
