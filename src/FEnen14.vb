@@ -670,7 +670,7 @@ L1:     Err_Message(Err.Number)
             HWIDE(0, i + 1) = Ac(0, i) * HLENG(0, i + 1) + Bc(0, i)
         Next
         HLENG(0, Sepa + 2) = Math.Sqrt(Math.Pow((Ryousen2 + ToolPass), 2) - Math.Pow(ToolPass, 2))
-        HWIDE(0, Sepa + 2) = Ac(0, Sepa + 1) * HLENG(0, Sepa + 1) + Bc(0, Sepa + 1)
+        HWIDE(0, Sepa + 2) = Ac(0, Sepa + 1) * HLENG(0, Sepa + 2) + Bc(0, Sepa + 1)
         X1t = Ryousen1 * Math.Cos(Tenkaku)
         Y1t = Ryousen1 * Math.Sin(Tenkaku)
         X2t = Xb(0)

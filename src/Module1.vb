@@ -800,14 +800,13 @@ Module Module1
     End Sub
 
     Public Sub draw_Line(ByVal X1f As Single, ByVal Y1f As Single, ByVal X2f As Single, ByVal Y2f As Single, ByVal red As Single)
-        Dim F1 As New FTenkaizu1
         Dim g As Graphics = F1.CreateGraphics()
         Dim p = New Pen(System.Drawing.Color.Red)
         g.DrawLine(p, X1f / red, Y1f / red, X2f / red, Y2f / red)
     End Sub
 
 
-    Public Sub Nozzle_Angle(ByVal suityoku As Short, ByVal TxtH As String, ByVal TxtD1 As String, ByVal TxtD2 As String, ByVal TxtC As String)
+    Public Sub Nozzle_Angle(ByVal suityoku As Short, ByVal TxtH As String, ByVal TxtD1 As String, ByVal TxtD2 As String, ByRef TxtC As String)
         On Error GoTo Err_Del
         ' Angle whose tangent is TxtH over half of TxtD2 - TxtD1, truncated to whole degrees; TxtH
         ' 100, TxtD1 200, TxtD2 400 give 45.
@@ -1022,8 +1021,8 @@ Err_Del:
         '＊＊＊＊一つ目の座標移動＊＊＊＊＊＊
         D1 = Math.Sqrt(X1f ^ 2 + Y1f ^ 2)
         D2 = Math.Sqrt(X2f ^ 2 + Y2f ^ 2)
-        R1 = Math.Atan(Y1f / X1f)
-        R2 = Math.Atan(Y2f / X2f)
+        R1 = Math.Atan2(Y1f, X1f)
+        R2 = Math.Atan2(Y2f, X2f)
         Ans1 = D1 * Math.Cos(Tenkaku - R1) + Xz
         Ans2 = D1 * Math.Sin(Tenkaku - R1) + Yz
         Ans3 = D2 * Math.Cos(Tenkaku - R2) + Xz
@@ -1387,7 +1386,7 @@ Err_Del:
         End If
         Dim p As New System.Diagnostics.Process '新しいプロセスを作成
         p.StartInfo.FileName = Module1.Path & "convert.exe"
-        p.StartInfo.Arguments = Module1.Pathf & "BANKIN0.TMP " & Thick
+        p.StartInfo.Arguments = """" & Module1.Pathf & "BANKIN0.TMP"" " & Thick
         p.Start()
         p.WaitForExit()
         p.Close()
@@ -1411,28 +1410,28 @@ Err_Del:
         If Module1.Xa11 = 0 And Module1.Ya11 > 0 Then A1 = PI / 2
         If Module1.Xa11 = 0 And Module1.Ya11 < 0 Then A1 = PI * 3 / 2
         If Module1.Xa11 < 0 And Module1.Ya11 > 0 Then A1 = PI + Math.Atan(Module1.Ya11 / Module1.Xa11)
-        If Module1.Xa11 < 0 And Module1.Ya11 < 0 Then A1 = PI + Math.Atan(Module1.Ya11 / Module1.Xa11)
+        If Module1.Xa11 < 0 And Module1.Ya11 <= 0 Then A1 = PI + Math.Atan(Module1.Ya11 / Module1.Xa11)
         If Module1.Xa11 > 0 And Module1.Ya11 < 0 Then A1 = 2 * PI + Math.Atan(Module1.Ya11 / Module1.Xa11)
         A2 = (Math.Atan(Module1.Ya21 / Module1.Xa21))
         If Module1.Xa21 = 0 And Module1.Ya21 = 0 Then A2 = 0
         If Module1.Xa21 = 0 And Module1.Ya21 > 0 Then A2 = PI / 2
         If Module1.Xa21 = 0 And Module1.Ya21 < 0 Then A2 = PI * 3 / 2
         If Module1.Xa21 < 0 And Module1.Ya21 > 0 Then A2 = PI + Math.Atan(Module1.Ya21 / Module1.Xa21)
-        If Module1.Xa21 < 0 And Module1.Ya21 < 0 Then A2 = PI + Math.Atan(Module1.Ya21 / Module1.Xa21)
+        If Module1.Xa21 < 0 And Module1.Ya21 <= 0 Then A2 = PI + Math.Atan(Module1.Ya21 / Module1.Xa21)
         If Module1.Xa21 > 0 And Module1.Ya21 < 0 Then A2 = 2 * PI + Math.Atan(Module1.Ya21 / Module1.Xa21)
         A3 = (Math.Atan(Module1.Ya12 / Module1.Xa12))
         If Module1.Xa12 = 0 And Module1.Ya12 = 0 Then A3 = 0
         If Module1.Xa12 = 0 And Module1.Ya12 > 0 Then A3 = PI / 2
         If Module1.Xa12 = 0 And Module1.Ya12 < 0 Then A3 = PI * 3 / 2
         If Module1.Xa12 < 0 And Module1.Ya12 > 0 Then A3 = PI + Math.Atan(Module1.Ya12 / Module1.Xa12)
-        If Module1.Xa12 < 0 And Module1.Ya12 < 0 Then A3 = PI + Math.Atan(Module1.Ya12 / Module1.Xa12)
+        If Module1.Xa12 < 0 And Module1.Ya12 <= 0 Then A3 = PI + Math.Atan(Module1.Ya12 / Module1.Xa12)
         If Module1.Xa12 > 0 And Module1.Ya12 < 0 Then A3 = 2 * PI + Math.Atan(Module1.Ya12 / Module1.Xa12)
         A4 = (Math.Atan(Module1.Ya22 / Module1.Xa22))
         If Module1.Xa22 = 0 And Module1.Ya22 = 0 Then A4 = 0
         If Module1.Xa22 = 0 And Module1.Ya22 > 0 Then A4 = PI / 2
         If Module1.Xa22 = 0 And Module1.Ya22 < 0 Then A4 = PI * 3 / 2
         If Module1.Xa22 < 0 And Module1.Ya22 > 0 Then A4 = PI + Math.Atan(Module1.Ya22 / Module1.Xa22)
-        If Module1.Xa22 < 0 And Module1.Ya22 < 0 Then A4 = PI + Math.Atan(Module1.Ya22 / Module1.Xa22)
+        If Module1.Xa22 < 0 And Module1.Ya22 <= 0 Then A4 = PI + Math.Atan(Module1.Ya22 / Module1.Xa22)
         If Module1.Xa22 > 0 And Module1.Ya22 < 0 Then A4 = 2 * PI + Math.Atan(Module1.Ya22 / Module1.Xa22)
         Module1.Xa11 = R1 * Math.Cos(A1 + Module1.CNe)
         Module1.Ya11 = R1 * Math.Sin(A1 + Module1.CNe)
@@ -1452,14 +1451,14 @@ Err_Del:
         If Module1.Xa11 = 0 And Module1.Ya11 > 0 Then A1 = PI / 2
         If Module1.Xa11 = 0 And Module1.Ya11 < 0 Then A1 = PI * 3 / 2
         If Module1.Xa11 < 0 And Module1.Ya11 > 0 Then A1 = PI + Math.Atan(Module1.Ya11 / Module1.Xa11)
-        If Module1.Xa11 < 0 And Module1.Ya11 < 0 Then A1 = PI + Math.Atan(Module1.Ya11 / Module1.Xa11)
+        If Module1.Xa11 < 0 And Module1.Ya11 <= 0 Then A1 = PI + Math.Atan(Module1.Ya11 / Module1.Xa11)
         If Module1.Xa11 > 0 And Module1.Ya11 < 0 Then A1 = 2 * PI + Math.Atan(Module1.Ya11 / Module1.Xa11)
         A2 = (Math.Atan(Module1.Ya21 / Module1.Xa21))
         If Module1.Xa21 = 0 And Module1.Ya21 = 0 Then A2 = 0
         If Module1.Xa21 = 0 And Module1.Ya21 > 0 Then A2 = PI / 2
         If Module1.Xa21 = 0 And Module1.Ya21 < 0 Then A2 = PI * 3 / 2
         If Module1.Xa21 < 0 And Module1.Ya21 > 0 Then A2 = PI + Math.Atan(Module1.Ya21 / Module1.Xa21)
-        If Module1.Xa21 < 0 And Module1.Ya21 < 0 Then A2 = PI + Math.Atan(Module1.Ya21 / Module1.Xa21)
+        If Module1.Xa21 < 0 And Module1.Ya21 <= 0 Then A2 = PI + Math.Atan(Module1.Ya21 / Module1.Xa21)
         If Module1.Xa21 > 0 And Module1.Ya21 < 0 Then A2 = 2 * PI + Math.Atan(Module1.Ya21 / Module1.Xa21)
         Module1.Xa11 = R1 * Math.Cos(A1 + Module1.CNe)
         Module1.Ya11 = R1 * Math.Sin(A1 + Module1.CNe)
@@ -1469,7 +1468,7 @@ Err_Del:
 
     Public Sub RotationAng()
         ' --- ※起動時の回転角を求める
-        If Module1.Xa21 > Module1.Xa11 And Module1.Ya21 > Module1.Ya11 Then Module1.CNe = Math.Atan((Module1.Ya21 - Module1.Ya11) / (Module1.Xa21 - Module1.Xa11))
+        If Module1.Xa21 > Module1.Xa11 And Module1.Ya21 >= Module1.Ya11 Then Module1.CNe = Math.Atan((Module1.Ya21 - Module1.Ya11) / (Module1.Xa21 - Module1.Xa11))
         If Module1.Xa21 < Module1.Xa11 And Module1.Ya21 > Module1.Ya11 Then Module1.CNe = PI + Math.Atan((Module1.Ya21 - Module1.Ya11) / (Module1.Xa21 - Module1.Xa11))
         If Module1.Xa21 < Module1.Xa11 And Module1.Ya21 <= Module1.Ya11 Then Module1.CNe = PI + Math.Atan((Module1.Ya21 - Module1.Ya11) / (Module1.Xa21 - Module1.Xa11))
         If Module1.Xa21 > Module1.Xa11 And Module1.Ya21 < Module1.Ya11 Then Module1.CNe = 2 * PI + Math.Atan((Module1.Ya21 - Module1.Ya11) / (Module1.Xa21 - Module1.Xa11))

@@ -29,6 +29,9 @@ Public Class DxfTests
         Dim F As FEnen2 = Hiraku("FEnen2")
         F.TxtD1.Text = "100" : F.TxtD2.Text = "200" : F.TxtH.Text = "150" : F.TxtX.Text = "20" : F.TxtT.Text = "4.5"
         Keisan(F)
+        ' The data folder takes the company's and product's names, which may hold a space.
+        Dim Moto As String = Pathf
+        Pathf = Moto & "bankin data/" : IO.Directory.CreateDirectory(Pathf)
         Outp_d = -1
         Try
             Dim Dxf As String = Shutsuryoku(F)
@@ -39,7 +42,7 @@ Public Class DxfTests
             Assert.Contains("thickness: 4.5", Kekka)
             Assert.Contains("LINE: " & Lines, Kekka)
         Finally
-            Outp_d = 0
+            Outp_d = 0 : Pathf = Moto
         End Try
         F.Close()
     End Sub
