@@ -201,8 +201,7 @@ Public Class FEnen8
                     Loop Until KI4 / 2 - YYY * Math.Tan(CR) - Math.Sqrt(((KI4 + Lha * YYY) / 2) ^ 2 - A ^ 2) < 0.01#
                     YAxt = YYY / Math.Cos(CR)
                 Else
-                    ' The arrays are reset already, so the drawing windows are hidden before the message.
-                    Temp_Del() : Err.Number = 6
+                    Err.Number = 6
                     GoTo Err_Button1_Click
                 End If
             End If

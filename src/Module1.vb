@@ -766,32 +766,33 @@ Module Module1
 
     Public Sub Err_Message(ByVal ErrNo As Integer)
         Beep()
-        ' Every listed code except 62 also runs Temp_Del, which hides the drawing forms, closes
-        ' all files, deletes the .TMP files and clears CC; 62 keeps them. Unlisted codes only beep.
+        ' Every listed code except 62 first runs Temp_Del, which hides the drawing forms, closes
+        ' all files, deletes the .TMP files and clears CC, so the message's loop repaints no
+        ' drawing over the reset arrays; 62 keeps them. Unlisted codes only beep.
         Select Case ErrNo
             Case 5
-                MsgBox("エラー！　必要なアプリをセットしてください。", MsgBoxStyle.Exclamation)
                 Call Temp_Del()
+                MsgBox("エラー！　必要なアプリをセットしてください。", MsgBoxStyle.Exclamation)
                 Exit Sub
             Case 6
-                MsgBox("計算エラー！　正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
                 Call Temp_Del()
+                MsgBox("計算エラー！　正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
                 Exit Sub
             Case 7
-                MsgBox("計算エラー！　D2=D3は「ト管_1」を使用してください。", MsgBoxStyle.Exclamation)
                 Call Temp_Del()
+                MsgBox("計算エラー！　D2=D3は「ト管_1」を使用してください。", MsgBoxStyle.Exclamation)
                 Exit Sub
             Case 9
-                MsgBox("計算エラー！　正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
                 Call Temp_Del()
+                MsgBox("計算エラー！　正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
                 Exit Sub
             Case 11
-                MsgBox("計算エラー！　正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
                 Call Temp_Del()
+                MsgBox("計算エラー！　正しいデータを入力して下さい。", MsgBoxStyle.Exclamation)
                 Exit Sub
             Case 53
-                MsgBox("エラー！　必要なファイルが見当たりません。", MsgBoxStyle.Exclamation)
                 Call Temp_Del()
+                MsgBox("エラー！　必要なファイルが見当たりません。", MsgBoxStyle.Exclamation)
                 Exit Sub
             Case 62
                 MsgBox("エラー！　必要なデータが不足しています。", MsgBoxStyle.Exclamation)
